@@ -1,0 +1,212 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class dlgMannWhitneyU
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel
+        Me.OK_Button = New System.Windows.Forms.Button
+        Me.Cancel_Button = New System.Windows.Forms.Button
+        Me.cboSigLevel = New System.Windows.Forms.ComboBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.optTwoTailed = New System.Windows.Forms.RadioButton
+        Me.optOneTailed = New System.Windows.Forms.RadioButton
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox
+        Me.CheckBoxMonteCarlo = New System.Windows.Forms.CheckBox
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TextBoxMonteCarlo = New System.Windows.Forms.TextBox
+        Me.TableLayoutPanel1.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        Me.GroupBox2.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TableLayoutPanel1
+        '
+        Me.TableLayoutPanel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TableLayoutPanel1.ColumnCount = 2
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Controls.Add(Me.OK_Button, 0, 0)
+        Me.TableLayoutPanel1.Controls.Add(Me.Cancel_Button, 1, 0)
+        Me.TableLayoutPanel1.Location = New System.Drawing.Point(196, 143)
+        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+        Me.TableLayoutPanel1.RowCount = 1
+        Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableLayoutPanel1.Size = New System.Drawing.Size(146, 29)
+        Me.TableLayoutPanel1.TabIndex = 0
+        '
+        'OK_Button
+        '
+        Me.OK_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.OK_Button.Location = New System.Drawing.Point(3, 3)
+        Me.OK_Button.Name = "OK_Button"
+        Me.OK_Button.Size = New System.Drawing.Size(67, 23)
+        Me.OK_Button.TabIndex = 0
+        Me.OK_Button.Text = "OK"
+        '
+        'Cancel_Button
+        '
+        Me.Cancel_Button.Anchor = System.Windows.Forms.AnchorStyles.None
+        Me.Cancel_Button.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Cancel_Button.Location = New System.Drawing.Point(76, 3)
+        Me.Cancel_Button.Name = "Cancel_Button"
+        Me.Cancel_Button.Size = New System.Drawing.Size(67, 23)
+        Me.Cancel_Button.TabIndex = 1
+        Me.Cancel_Button.Text = "Cancel"
+        '
+        'cboSigLevel
+        '
+        Me.cboSigLevel.FormattingEnabled = True
+        Me.cboSigLevel.Location = New System.Drawing.Point(270, 35)
+        Me.cboSigLevel.Name = "cboSigLevel"
+        Me.cboSigLevel.Size = New System.Drawing.Size(70, 21)
+        Me.cboSigLevel.TabIndex = 8
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(164, 38)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(100, 13)
+        Me.Label1.TabIndex = 7
+        Me.Label1.Text = "Significance Level="
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.optTwoTailed)
+        Me.GroupBox1.Controls.Add(Me.optOneTailed)
+        Me.GroupBox1.Location = New System.Drawing.Point(10, 8)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(131, 64)
+        Me.GroupBox1.TabIndex = 9
+        Me.GroupBox1.TabStop = False
+        '
+        'optTwoTailed
+        '
+        Me.optTwoTailed.AutoSize = True
+        Me.optTwoTailed.Location = New System.Drawing.Point(14, 40)
+        Me.optTwoTailed.Name = "optTwoTailed"
+        Me.optTwoTailed.Size = New System.Drawing.Size(74, 17)
+        Me.optTwoTailed.TabIndex = 1
+        Me.optTwoTailed.TabStop = True
+        Me.optTwoTailed.Text = "Two-tailed"
+        Me.optTwoTailed.UseVisualStyleBackColor = True
+        '
+        'optOneTailed
+        '
+        Me.optOneTailed.AutoSize = True
+        Me.optOneTailed.Location = New System.Drawing.Point(14, 17)
+        Me.optOneTailed.Name = "optOneTailed"
+        Me.optOneTailed.Size = New System.Drawing.Size(73, 17)
+        Me.optOneTailed.TabIndex = 0
+        Me.optOneTailed.TabStop = True
+        Me.optOneTailed.Text = "One-tailed"
+        Me.optOneTailed.UseVisualStyleBackColor = True
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.CheckBoxMonteCarlo)
+        Me.GroupBox2.Controls.Add(Me.Label3)
+        Me.GroupBox2.Controls.Add(Me.Label2)
+        Me.GroupBox2.Controls.Add(Me.TextBoxMonteCarlo)
+        Me.GroupBox2.Location = New System.Drawing.Point(10, 78)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(330, 53)
+        Me.GroupBox2.TabIndex = 26
+        Me.GroupBox2.TabStop = False
+        '
+        'CheckBoxMonteCarlo
+        '
+        Me.CheckBoxMonteCarlo.AutoSize = True
+        Me.CheckBoxMonteCarlo.Location = New System.Drawing.Point(12, 19)
+        Me.CheckBoxMonteCarlo.Name = "CheckBoxMonteCarlo"
+        Me.CheckBoxMonteCarlo.Size = New System.Drawing.Size(91, 17)
+        Me.CheckBoxMonteCarlo.TabIndex = 18
+        Me.CheckBoxMonteCarlo.Text = "Bootstrapping"
+        Me.CheckBoxMonteCarlo.UseVisualStyleBackColor = True
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(244, 20)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(69, 13)
+        Me.Label3.TabIndex = 21
+        Me.Label3.Text = "(Max. 50000)"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(124, 19)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(27, 13)
+        Me.Label2.TabIndex = 19
+        Me.Label2.Text = "N = "
+        '
+        'TextBoxMonteCarlo
+        '
+        Me.TextBoxMonteCarlo.Location = New System.Drawing.Point(157, 17)
+        Me.TextBoxMonteCarlo.Name = "TextBoxMonteCarlo"
+        Me.TextBoxMonteCarlo.Size = New System.Drawing.Size(66, 20)
+        Me.TextBoxMonteCarlo.TabIndex = 20
+        '
+        'dlgMannWhitneyU
+        '
+        Me.AcceptButton = Me.OK_Button
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.Cancel_Button
+        Me.ClientSize = New System.Drawing.Size(354, 184)
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.cboSigLevel)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TableLayoutPanel1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "dlgMannWhitneyU"
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "Mann-Whitney U Test"
+        Me.TableLayoutPanel1.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.GroupBox2.ResumeLayout(False)
+        Me.GroupBox2.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents cboSigLevel As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents optTwoTailed As System.Windows.Forms.RadioButton
+    Friend WithEvents optOneTailed As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents CheckBoxMonteCarlo As System.Windows.Forms.CheckBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TextBoxMonteCarlo As System.Windows.Forms.TextBox
+
+End Class
