@@ -4,6 +4,7 @@
 ''' </summary>
 Module modCovMatrix
     Dim iSize As Integer
+    Dim a As Integer, b As Integer  ' loop counters, apart from the shared Bitmap b
     Dim dVariation(,) As Double, dSumXY(,) As Double
     Dim dCovMatP(,) As Double, dCovMatS(,) As Double
     'dData(,)
