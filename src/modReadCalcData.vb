@@ -145,6 +145,34 @@ Module modReadCalcData
         sCode = ""
     End Sub
     ''' <summary>
+    ''' Skillings-Mack and Durbin data write a missing value as a dot standing alone inside the
+    ''' braces, e.g. "{ 3.1 . 4.4 }". Each such dot in sCodeOri becomes dMissingValue, a whole
+    ''' number below every value the initialJob before it read, so initialJobAfterReading keeps
+    ''' the cell and missing cells sort ahead of the observed ones in each block. The dialogs
+    ''' take dData &lt; dMissingValue + 0.5 as a missing cell.
+    ''' </summary>
+    Sub handleMissingValuesInSMtest()
+        Dim sTemp As String = "", sChar As String
+        Dim lIndex As Long, lParen As Long = 0
+
+        dMissingValue = Int(dTotMin) - 1
+        For lIndex = 1 To Len(sCodeOri)
+            sChar = Mid(sCodeOri, lIndex, 1)
+            If sChar = "{" Then
+                lParen += 1
+            ElseIf sChar = "}" Then
+                lParen -= 1
+            ElseIf sChar = "." And lParen > 0 Then
+                ' Inside braces lIndex is at least 2, and Mid returns "" past the end.
+                If Not IsNumeric(Mid(sCodeOri, lIndex - 1, 1)) And Not IsNumeric(Mid(sCodeOri, lIndex + 1, 1)) Then
+                    sChar = " " & CStr(dMissingValue) & " "
+                End If
+            End If
+            sTemp &= sChar
+        Next
+        sCodeOri = sTemp
+    End Sub
+    ''' <summary>
     ''' sCodeOri must already be set and sCode empty, since fillWhiteSpace appends to sCode;
     ''' readCodeOnly does both. Group names are not read here.
     ''' </summary>
