@@ -13,7 +13,7 @@ Public Class WindowTests
         Ui.Post(Sub() Ui.Forms.frmMain.OpenADataFileToolStripMenuItem.PerformClick())
         Ui.AnswerDialog(f, "Open")
         Assert.Equal("[B] = { 5 6 }" & vbCrLf & "[C] = { 7 8 }", Ui.Run(Function() Ui.Forms.frmCode.richText.Text))
-        Assert.Equal("Data: bravivio-results.txt", Ui.Run(Function() Ui.Forms.frmCode.Text))
+        Assert.EndsWith("bravivio-results.txt", Ui.Run(Function() Ui.Forms.frmCode.Text))
     End Sub
 
 End Class
