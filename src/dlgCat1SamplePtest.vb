@@ -348,7 +348,7 @@ Public Class dlgCat1SamplePtest
         sTemp += "    P(Z < " & writeDD(dZl) & " or Z > " & writeDD(dZr) & ") = " & writeDD(dSumTotal) & vbCrLf
         sTemp += vbCrLf
 
-        dSumTemp = dSumTotal
+        dProb = dSumTotal
         sDocu += sTemp
 
     End Sub

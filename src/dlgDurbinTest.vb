@@ -376,7 +376,7 @@ L0:
 		dT1 = (jt - 1) / (dA - dC) * (dRSqSum - jr * dC)
 		dT2 = (dT1 / (jt - 1)) * (jb * jk - jb - jt + 1) / (jb * jk - jb - dT1)
 
-		jDF1 = jk - 1
+		jDF1 = jt - 1
 		jDF2 = jb * jk - jb - jt + 1
 
 		dCriX = findChiFromP(dSigLevel, jt - 1)
@@ -488,7 +488,7 @@ L0:
 		sData = sData & "    Number of blocks(b) = " & jb & vbCrLf
 		sData = sData & "    Number of times each treatment appears(r) = " & jr & vbCrLf & vbCrLf
 		' Degree of freddom is as follows: 
-		sData = sData & "    DF1 = k - 1 = " & jDF1 & vbCrLf
+		sData = sData & "    DF1 = t - 1 = " & jDF1 & vbCrLf
 		sData = sData & "    DF2 = bk - b - t + 1 = " & jDF2 & vbCrLf & vbCrLf
 		sDocu = sDocu & sData
 	End Sub

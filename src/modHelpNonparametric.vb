@@ -114,7 +114,7 @@ Module modHelpNonparametric
         sTmp &= " HOW TO USE THE TWO SAMPLE SIGN TEST?                        " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The test compares two paired samples, e.g. before and after," & vbCrLf
-        sTmp &= " by the signs of the differences Group 2 - Group 1. Zero     " & vbCrLf
+        sTmp &= " by the signs of the differences Group 1 - Group 2. Zero     " & vbCrLf
         sTmp &= " differences are dropped; the count of positive signs follows" & vbCrLf
         sTmp &= " the binomial distribution B(n, 0.5) under Ho.               " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
@@ -617,7 +617,9 @@ Module modHelpNonparametric
         sTmp &= " The test asks whether the rows and columns of a small table " & vbCrLf
         sTmp &= " of counts are independent, using exact probabilities. Counts" & vbCrLf
         sTmp &= " must be whole numbers of zero or more. Tables of 2 x 2 to   " & vbCrLf
-        sTmp &= " 2 x 5, 5 x 2 and 3 x 3 are accepted. Input each row:        " & vbCrLf
+        sTmp &= " 2 x 5, 3 x 2 to 5 x 2 and 3 x 3 are accepted.               " & vbCrLf
+        sTmp &= "                                                             " & vbCrLf
+        sTmp &= " Input each row of the table as a data set:                  " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= "    [Treated] = { 8 2 }                                      " & vbCrLf
         sTmp &= "    [Control] = { 1 5 }                                      " & vbCrLf
