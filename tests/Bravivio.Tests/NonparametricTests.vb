@@ -1,0 +1,244 @@
+''' <summary>
+''' The Nonparametric and Categorical menus (frmMain.5.vb). The expected figures were computed apart
+''' with python3 and scipy (stats.mannwhitneyu, kruskal, friedmanchisquare, ...) or, where scipy
+''' has no such test, with numpy from the test's textbook formula.
+''' </summary>
+Public Class NonparametricTests
+
+    Private Const Two As String = "[Female] = { 92 85 89 91 94 78 }" & vbLf & "[Male] = { 98 88 84 96 90 99 97 }"
+    Private Const Three As String = "[A] = { 27 31 25 30 29 }" & vbLf & "[B] = { 33 35 30 36 }" & vbLf & "[C] = { 24 26 22 28 25 23 }"
+    Private Const Spread As String = "[A] = { 10 16 18 25 30 12 }" & vbLf & "[B] = { 19 20 21 18 22 17 }"
+    Private Const SkillingsMack As String = "{ 3.2 4.1 3.8 4.3 }" & vbLf & "{ 3.1 3.9 3.4 . }" & vbLf & "{ 4.3 4.7 4.5 4.6 }" & vbLf & "{ 3.5 4.2 . 4.6 }" & vbLf & "{ 3.6 4.6 4.2 4.8 }"
+    Private Const Durbin As String = "{ 3 5 2 . }" & vbLf & "{ 4 6 . 1 }" & vbLf & "{ 7 . 8 3 }" & vbLf & "{ . 9 6 4 }"
+
+    ''' <summary>Clicks the menu item with the data, sets the dialog, clicks its OK and returns the Results window.</summary>
+    Private Shared Function Test(ByVal data As String, ByVal item As Func(Of frmMain, ToolStripItem), ByVal ok As Func(Of Button), Optional ByVal fill As Action = Nothing) As String
+        Ui.Menu(data, item)
+        Ui.Run(Sub()
+                   If fill IsNot Nothing Then fill()
+                   ok().PerformClick()
+               End Sub)
+        Return Ui.Results()
+    End Function
+
+    Private Shared Sub Has(ByVal r As String, ParamArray ByVal parts() As String)
+        For Each p As String In parts
+            Assert.Contains(p, r)
+        Next
+    End Sub
+
+    Private Shared Function IsOpen(Of T As Form)() As Boolean
+        Return Ui.Run(Function() Application.OpenForms.OfType(Of T)().Any())
+    End Function
+
+    <Fact>
+    Public Sub WaldWolfowitzRunsTest()
+        ' P(R <= 8) for n1 = 6, n2 = 7 from the exact runs distribution.
+        Has(Test(Two, Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
+            "Runs =    8", "P(min) = P(Run <= 8) = 0.7331")
+    End Sub
+
+    <Fact>
+    Public Sub MannWhitneyUTest()
+        Has(Test(Two, Function(m) m.MannWhitneyUTestToolStripMenuItem1, Function() Ui.Forms.dlgMannWhitneyU.OK_Button),
+            "U  = 12", "P(U1<=12 or U2<=12) = 0.234266")
+    End Sub
+
+    <Fact>
+    Public Sub KolmogorovSmirnovTest()
+        Has(Test(Two, Function(m) m.KolmogorovSmirnovTestToolStripMenuItem, Function() Ui.Forms.dlgKolmogorovSmirnovTest.OK_Button,
+                 Sub() Ui.Forms.dlgKolmogorovSmirnovTest.optTwoTailed.Checked = True),
+            "Dmax = 0.571429", "Exact P(>= Dmax) = 252 / 1716 = 0.146853")
+    End Sub
+
+    <Fact>
+    Public Sub FlignerPolicelloTest()
+        Has(Test(Two, Function(m) m.FlignerPolicelloTestToolStripMenuItem1, Function() Ui.Forms.dlgFlignerPolicelloTest.OK_Button),
+            "= -1.326978", "342 / 1716 = 0.199301", "P(>|z|) = 0.184516")
+    End Sub
+
+    <Fact>
+    Public Sub TwoSampleSignTest()
+        ' D = X1 - X2: seven negative, one zero (dropped), one positive; scipy binomtest(1, 8, alternative="less").
+        Has(Test("{ 72 80 65 78 84 70 75 81 60 }" & vbLf & "{ 75 84 66 78 90 76 79 85 50 }",
+                 Function(m) m.TwoSampleSignTestToolStripMenuItem1, Function() Ui.Forms.dlgSignTestPaired.OK_Button,
+                 Sub() Ui.Forms.dlgSignTestPaired.cboWhich.Text = "is less than"),
+            "Ha: Median 1 is less than Median 2", "n  = 8", "TS = 1", "P(<=1) = 0.035156")
+    End Sub
+
+    <Fact>
+    Public Sub WilcoxonSignedRankTest()
+        Has(Test("{ 72 80 65 78 84 70 75 81 }" & vbLf & "{ 75 86 67 77 91 78 79 86 }",
+                 Function(m) m.WilcoxonSignedRankTestPairedSamplesToolStripMenuItem, Function() Ui.Forms.dlgWilcoxonSignedRankPairedSample.OK_Button),
+            "P(<=1 or >=35) = 0.015625", "W' = sum of positive ranks = 35", "P(>|Z|) = 0.01729")
+    End Sub
+
+    <Fact>
+    Public Sub KruskalWallisHTest()
+        Has(Test(Three, Function(m) m.KruskalWallisHTestToolStripMenuItem, Function() Ui.Forms.dlgKruskalWallis.OK_Button),
+            "= 9.980854", "P(>H) = 0.006803")
+    End Sub
+
+    <Fact>
+    Public Sub MedianTest()
+        Has(Test(Three, Function(m) m.MedianTestToolStripMenuItem, Function() Ui.Forms.dlgMoodsMedian.OK_Button),
+            "= 10.178571", "P(>Chi-Square) = 0.006162")
+    End Sub
+
+    <Fact>
+    Public Sub JonckheereTerpstraTest()
+        ' U = 62, E(U) = 32.5, Var(U) = 72.92; with the tie correction Z = 59 / sqrt(290.24).
+        Has(Test("[Low] = { 22 24 25 23 26 }" & vbLf & "[Middle] = { 25 27 29 28 }" & vbLf & "[High] = { 30 28 33 31 32 }",
+                 Function(m) m.JonckheereTerpstraTestToolStripMenuItem1, Function() Ui.Forms.dlgJonckheere.OK_Button),
+            "Z = 59 / (290.238095 ^ 0.5) = 3.463178", "P(>Z) = 0.000267", "Z = (62 - 32.5) / 72.916667 ^ 0.5 = 3.454686", "P(>Z) = 0.000276")
+    End Sub
+
+    <Fact>
+    Public Sub FriedmanTest()
+        Has(Test("{ 7.0 9.9 8.5 5.1 }" & vbLf & "{ 5.3 5.7 4.7 3.5 }" & vbLf & "{ 4.9 7.6 5.5 2.8 }" & vbLf & "{ 8.8 8.9 8.1 3.3 }",
+                 Function(m) m.FriedmanTestToolStripMenuItem1, Function() Ui.Forms.dlgFriedmanTest.OK_Button),
+            "Q = 18 / 1.666667 = 10.8", "P(>Q) = 0.012858")
+    End Sub
+
+    <Fact>
+    Public Sub QuadeTest()
+        Has(Test("{ 31 27 24 }" & vbLf & "{ 31 28 31 }" & vbLf & "{ 45 29 46 }" & vbLf & "{ 21 18 48 }" & vbLf & "{ 42 36 46 }",
+                 Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button),
+            "= 109.5", "= 57.1", "= 4.358779", "P(>F) = 0.052441")
+    End Sub
+
+    <Fact>
+    Public Sub PageTrendTest()
+        Has(Test("{ 2.1 2.9 3.5 4.2 }" & vbLf & "{ 1.8 2.6 2.4 3.9 }" & vbLf & "{ 2.5 2.7 3.8 3.6 }" & vbLf & "{ 1.9 3.1 3.3 4.0 }",
+                 Function(m) m.ToolStripMenuItem2, Function() Ui.Forms.dlgPageTrend.OK_Button),
+            "= 118", "P(>Z) = 0.000911")
+    End Sub
+
+    <Fact>
+    Public Sub SkillingsMackTestWithMissingValues()
+        Dim r As String = Test(SkillingsMack, Function(m) m.SkillingsMackTestToolStripMenuItem, Function() Ui.Forms.dlgSkillingsMack.OK_Button)
+        Has(r, "      2 |     3.1     3.9     3.4       .", "S' = { 4 3 4 3 4 }", "A' = { -10.44  5.61  -2.32  7.15 }",
+            "A'S(-1)A = 11.813797", "P(>X) = 0.008049")
+    End Sub
+
+    <Fact>
+    Public Sub DurbinTest()
+        ' t = 4, b = 4, k = 3, r = 3: T1 against chi-square(3), T2 against F(t - 1, bk - b - t + 1) = F(3, 5).
+        Has(Test(Durbin, Function(m) m.DurbinTestToolStripMenuItem, Function() Ui.Forms.dlgDurbinTest.OK_Button),
+            "T1 = 6.75", "P(Chi>T1) = 0.080308", "T2 = 9", "P(F>T2) = 0.018527")
+    End Sub
+
+    <Fact>
+    Public Sub SiegelTukeyTest()
+        ' P(U <= 4) for n1 = n2 = 6 is 12 / 924.
+        Has(Test(Spread, Function(m) m.SiegelTukeyTestToolStripMenuItem, Function() Ui.Forms.dlgSiegelTukey.OK_Button),
+            "R1 = 25.5", "P(X <= 4) = 0.012987", "Z = -13 / 6.244998 = -2.081666")
+    End Sub
+
+    <Fact>
+    Public Sub LeveneTest()
+        Has(Test(Spread & vbLf & "[C] = { 14 23 19 28 11 }", Function(m) m.LevenesTestForVarianceToolStripMenuItem1, Function() Ui.Forms.dlgVarianceLevene.OK_Button),
+            "Test Statistic(W) = 3.553195  (with mean)", "P(>W) = 0.056493")
+    End Sub
+
+    <Fact>
+    Public Sub SpearmanRankCorrelationTest()
+        Has(Test("[Math] = { 86 72 90 65 78 94 70 }" & vbLf & "[Science] = { 80 75 92 60 74 88 79 }",
+                 Function(m) m.SpearmanRankCorrelationTestToolStripMenuItem, Function() Ui.Forms.dlgSpearman.OK_Button),
+            "= 0.821429", "P(>|t|) = 0.023449")
+    End Sub
+
+    <Fact>
+    Public Sub KendallCoefficientW()
+        Has(Test("{ 1 2 3 4 5 }" & vbLf & "{ 2 1 3 5 4 }" & vbLf & "{ 1 3 2 4 5 }",
+                 Function(m) m.KendallCoefficientWToolStripMenuItem, Function() Ui.Forms.dlgKendall.OK_Button),
+            "= 0.844444", "ChiSq = 3 * (5 - 1) * 0.844444 = 10.133333", "P(>ChiSq) = 0.038241")
+    End Sub
+
+    <Fact>
+    Public Sub CountNominalData()
+        Ui.Menu("[Color] = { red blue red green blue red }" & vbLf & "[Size] = { S M S L M M }", Function(m) m.CountToolStripMenuItem)
+        Has(Ui.Results(), "red                3   50.00%", "blue       = { 0       2       0       }", "red        = { 0       1       2       }")
+    End Sub
+
+    <Fact>
+    Public Sub OneSampleProportionTest()
+        ' 9 'yes' of 12 against 0.5, two-sided: the normal p-value decides the comment above the interval.
+        Dim r As String = Test("{ yes no yes yes no yes no yes yes yes yes yes }", Function(m) m.OneSampleProportionTestToolStripMenuItem,
+                               Function() Ui.Forms.dlgCat1SamplePtest.OK_Button, Sub() Ui.Forms.dlgCat1SamplePtest.cboCat.Text = "yes")
+        Has(r, "= 9 / 12 = 0.75", "P(Z < -1.732051 or Z > 1.732051) = 0.083264" & vbCrLf & vbCrLf & "    Fail to reject", "p-value = 0.145996")
+    End Sub
+
+    <Fact>
+    Public Sub TwoSampleProportionTest()
+        Has(Test("[Male] = { yes no yes yes no yes no yes }" & vbLf & "[Female] = { no no yes no yes no no yes no no }",
+                 Function(m) m.TwoSampleProportionTestToolStripMenuItem, Function() Ui.Forms.dlgCat2SamplePtest.OK_Button),
+            "Z = -0.325 / 0.235702 = -1.378858", "P(>|Z|) = 0.167939")
+    End Sub
+
+    <Fact>
+    Public Sub ChiSquareGoodnessOfFitTest()
+        Has(Test("[Observed] = { 18 22 20 40 }" & vbLf & "[Expected] = { 25 25 25 25 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1, Function() Ui.Forms.dlgChiGood.OK_Button),
+            "ChiSq = 12.32", "P(>ChiSq) = 0.006364")
+    End Sub
+
+    <Fact>
+    Public Sub ChiSquareIndependenceTest()
+        Has(Test("[Male] = { 20 30 15 }" & vbLf & "[Female] = { 25 20 30 }", Function(m) m.ChiSquareIndependenceTestToolStripMenuItem1, Function() Ui.Forms.dlgChiIndependence.OK_Button),
+            "ChiSq = 6.876353", "P(>ChiSq) = 0.032123")
+    End Sub
+
+    <Fact>
+    Public Sub FisherExactTest()
+        Has(Test("[Treated] = { 8 2 }" & vbLf & "[Control] = { 1 5 }", Function(m) m.FisherExactTestToolStripMenuItem, Function() Ui.Forms.dlgFisherExact.OK_Button),
+            "Two-sided P = 0.034965")
+        ' 2 x 3 (Freeman-Halton, all 13 tables with the same margins enumerated apart).
+        Has(Test("{ 3 1 0 }" & vbLf & "{ 0 2 4 }", Function(m) m.FisherExactTestToolStripMenuItem, Function() Ui.Forms.dlgFisherExact.OK_Button),
+            "13 data tables", "Two-sided P = 0.033333")
+    End Sub
+
+    <Fact>
+    Public Sub HelpOnEmptyDataOrOnRequest()
+        Ui.Menu("", Function(m) m.DurbinTestToolStripMenuItem)
+        Has(Ui.Results(), "HOW TO USE THE DURBIN TEST?", "    [Block4] = { . 9 6 4 }")
+        Ui.Run(Sub()
+                   Ui.Forms.frmCode.richText.Text = Two
+                   Ui.Forms.frmDocu.richText.Text = "Help"
+                   Ui.Forms.frmMain.TwoSampleSignTestToolStripMenuItem1.PerformClick()
+               End Sub)
+        Has(Ui.Results(), "HOW TO USE THE TWO SAMPLE SIGN TEST?")
+        Assert.False(IsOpen(Of dlgSignTestPaired)())
+    End Sub
+
+    <Fact>
+    Public Sub DataThatFailTheChecks()
+        Ui.Menu("{ 1 2 3 }", Function(m) m.MannWhitneyUTestToolStripMenuItem1)
+        Has(Ui.Results(), "TWO GROUPS OF DATA ARE REQUIRED!")
+        Assert.False(IsOpen(Of dlgMannWhitneyU)())
+        Ui.Menu("{ 1 2 3 }" & vbLf & "{ 4 5 }", Function(m) m.TwoSampleSignTestToolStripMenuItem1)
+        Has(Ui.Results(), "All groups must have the same number of elements!")
+        Ui.Menu("{ 3 1.5 }" & vbLf & "{ 0 2 }", Function(m) m.FisherExactTestToolStripMenuItem)
+        Has(Ui.Results(), "HOW TO USE THE FISHER EXACT TEST?")
+        ' Four blocks of 3, 3, 3 and 4 values are not a balanced incomplete block design.
+        Dim r As String = Test("{ 3 5 2 . }" & vbLf & "{ 4 6 . 1 }" & vbLf & "{ 7 . 8 3 }" & vbLf & "{ 5 9 6 4 }",
+                               Function(m) m.DurbinTestToolStripMenuItem, Function() Ui.Forms.dlgDurbinTest.OK_Button)
+        Has(r, "HOW TO USE THE DURBIN TEST?")
+        Assert.DoesNotContain("T1 =", r)
+    End Sub
+
+    <Fact>
+    Public Sub MissingValuesWithSmallValuesAndEitherLayout()
+        ' Values below 0.5 and negative ones stay observed: only the dot is missing.
+        Has(Test("{ 0.2 -1.5 0.4 }" & vbLf & "{ 0.1 0.3 -2 }" & vbLf & "{ 0.5 . 0.25 }", Function(m) m.SkillingsMackTestToolStripMenuItem, Function() Ui.Forms.dlgSkillingsMack.OK_Button),
+            "S' = { 3 3 2 }", "A'S(-1)A = 0.25", "P(>X) = 0.882497")
+        ' The same data as SkillingsMackTestWithMissingValues, one data set for each treatment.
+        Has(Test("{ 3.2 3.1 4.3 3.5 3.6 }" & vbLf & "{ 4.1 3.9 4.7 4.2 4.6 }" & vbLf & "{ 3.8 3.4 4.5 . 4.2 }" & vbLf & "{ 4.3 . 4.6 4.6 4.8 }",
+                 Function(m) m.SkillingsMackTestToolStripMenuItem, Function() Ui.Forms.dlgSkillingsMack.OK_Button, Sub() Ui.Forms.dlgSkillingsMack.radioTreatment.Checked = True),
+            "A'S(-1)A = 11.813797")
+        ' Without a dot the shorter block fails the equal-length check.
+        Ui.Menu("{ 3 4 5 }" & vbLf & "{ 3 4 }", Function(m) m.SkillingsMackTestToolStripMenuItem)
+        Has(Ui.Results(), "All groups must have the same number of elements!")
+        Assert.False(IsOpen(Of dlgSkillingsMack)())
+    End Sub
+
+End Class
