@@ -404,8 +404,8 @@ NextRun2:
     Private Sub updateFirstTieForMin()
         '
         ' update the 1st tie for minimum
-        Dim itij As Integer = 0
-        Dim itie As Object = 0
+        Dim itij As Integer = 1
+        Dim itiee As Object = 0
         Dim stackSample As New System.Collections.Stack
         '
         If iTie(1) = 0 Then
@@ -416,19 +416,19 @@ NextRun2:
             ' The first position whose block number differs from the next one marks the end of the
             ' first tie block.
             If iTie(i) <> iTie(i + 1) Then
-                itie = i
+                itiee = i
                 Exit For
             End If
         Next i
         '
-        If iWhichSample(itie) = iWhichSample(itie + 1) Then
+        If iWhichSample(itiee) = iWhichSample(itiee + 1) Then
             GoTo NextRun
         End If
         '
-        For i As Integer = itij To itie
+        For i As Integer = itij To itiee
             stackSample.Push(iWhichSample(i))
         Next i
-        For i As Integer = itij To itie
+        For i As Integer = itij To itiee
             iWhichSample(i) = stackSample.Pop()
         Next i
         '

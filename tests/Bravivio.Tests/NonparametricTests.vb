@@ -36,6 +36,9 @@ Public Class NonparametricTests
         ' P(R <= 8) for n1 = 6, n2 = 7 from the exact runs distribution.
         Has(Test(Two, Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
             "Runs =    8", "P(min) = P(Run <= 8) = 0.7331")
+        ' The tied 3s and 4s allow 4 to 6 runs (all orders of the ties enumerated apart).
+        Has(Test("{ 1 2 3 4 5 }" & vbLf & "{ 3 4 6 7 8 }", Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
+            "Runs =    4      Runs =    6", "P(min) = P(Run <= 4) = 0.166667", "P(max) = P(Run <= 6) = 0.642857")
     End Sub
 
     <Fact>
