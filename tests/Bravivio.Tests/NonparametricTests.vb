@@ -183,6 +183,9 @@ Public Class NonparametricTests
     Public Sub ChiSquareGoodnessOfFitTest()
         Has(Test("[Observed] = { 18 22 20 40 }" & vbLf & "[Expected] = { 25 25 25 25 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1, Function() Ui.Forms.dlgChiGood.OK_Button),
             "ChiSq = 12.32", "P(>ChiSq) = 0.006364")
+        ' Expected proportions that sum to 1 are scaled to the observed total.
+        Has(Test("{ 18 22 20 40 }" & vbLf & "{ 0.25 0.25 0.25 0.25 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1, Function() Ui.Forms.dlgChiGood.OK_Button),
+            "ChiSq = 12.32")
     End Sub
 
     <Fact>
@@ -220,6 +223,8 @@ Public Class NonparametricTests
         Assert.False(IsOpen(Of dlgMannWhitneyU)())
         Ui.Menu("{ 1 2 3 }" & vbLf & "{ 4 5 }", Function(m) m.TwoSampleSignTestToolStripMenuItem1)
         Has(Ui.Results(), "All groups must have the same number of elements!")
+        Ui.Menu("{ 18 22 20 40 }" & vbLf & "{ 20 20 20 20 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1)
+        Assert.False(IsOpen(Of dlgChiGood)())
         Ui.Menu("{ 3 1.5 }" & vbLf & "{ 0 2 }", Function(m) m.FisherExactTestToolStripMenuItem)
         Has(Ui.Results(), "HOW TO USE THE FISHER EXACT TEST?")
         ' Four blocks of 3, 3, 3 and 4 values are not a balanced incomplete block design.
