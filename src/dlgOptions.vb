@@ -119,7 +119,8 @@ Public Class dlgOptions
         End If
         '...Format
         If isDecimalComma Then
-            sTmpP = Me.cboDeci.Text
+            ' The entries carry the separator in force at Load, which may just have been changed.
+            sTmpP = Replace(Me.cboDeci.Text, ".", ",")
             If sTmpP = "12" Then
                 iDeci = 0
             ElseIf sTmpP = "12,1" Then
@@ -140,7 +141,7 @@ Public Class dlgOptions
                 iDeci = 2
             End If
         Else
-            sTmpP = Me.cboDeci.Text
+            sTmpP = Replace(Me.cboDeci.Text, ",", ".")
             If sTmpP = "12" Then
                 iDeci = 0
             ElseIf sTmpP = "12.1" Then

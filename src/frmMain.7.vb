@@ -48,12 +48,13 @@ Partial Public Class frmMain
         If Len(strCode) < 2 Or LCase(Mid(strDocu, 1, 4)) = "help" Then
             howGtestGood()
         Else
-            initialJob() : handleDecimal()
+            initialJob()
             ' The first failing check shows the format text and stops, so the dialog opens only
-            ' when all four pass.
+            ' when all four pass. handleDecimal reads group 2, so it waits for the group checks.
             If isLegalData = False Then dataFormat2c() : Exit Sub
             If isTwoGroup() = False Then dataFormat2c() : Exit Sub
             If isEqualNoOfElement() = False Then dataFormat2c() : Exit Sub
+            handleDecimal()
             If isEqualSum() = False Then dataFormat2c() : Exit Sub
             dlgGtestGood.MdiParent = Me
             dlgGtestGood.Show()

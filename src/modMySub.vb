@@ -2353,7 +2353,8 @@ Errs:
                 ' Example: group 1 sums to 200 and group 2 holds 0.25 and 0.75, giving 50 and 150.
                 dData(2, i) = dData(2, i) * sum
             Next
+            dSum(2) = sum
+            dMean(2) = sum / iLess
         End If
-        dSum(2) = sum
     End Sub
 End Module
