@@ -555,7 +555,7 @@ Here:       dataFormat3d()
     Private Sub PoissonTableToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PoissonTableToolStripMenuItem.Click
 
         unloadChildren()
-        dlgPoisson.MdiParent = Me
+        dlgPoissonTable.MdiParent = Me
         dlgPoissonTable.Show()
 
     End Sub
