@@ -221,8 +221,8 @@ Here:       howSimpleLogisticRegression()
     '
     Private Sub RandomNumbersToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RandomNumbersToolStripMenuItem.Click
 
-        dlgRandomNumber.MdiParent = Me
         unloadChildren()
+        dlgRandomNumber.MdiParent = Me
         dlgRandomNumber.Show()
         Exit Sub
 
@@ -230,8 +230,8 @@ Here:       howSimpleLogisticRegression()
 
     Private Sub RandomNumbersFromNormalDistributionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RandomNumbersFromNormalDistributionToolStripMenuItem.Click
 
-        dlgRandomNumber.MdiParent = Me
         unloadChildren()
+        dlgRandomNumberNormal.MdiParent = Me
         dlgRandomNumberNormal.Show()
         Exit Sub
 
@@ -289,7 +289,7 @@ Here:       howSimpleLogisticRegression()
         Dim stream As StreamReader
 
         unloadChildren()
-        dlgOptions.MdiParent = Me
+        frmCode.MdiParent = Me
         frmCode.Show()
 
         Dim sData As String = ""
@@ -459,7 +459,7 @@ Here:       howSimpleLogisticRegression()
     Private Sub ViewDataWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewDataWindowToolStripMenuItem.Click
 
         unloadChildren()
-        dlgOptions.MdiParent = Me
+        frmCode.MdiParent = Me
         frmCode.Show()
 
     End Sub
@@ -467,7 +467,7 @@ Here:       howSimpleLogisticRegression()
     Private Sub ViewResultWindowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewResultWindowToolStripMenuItem.Click
 
         unloadChildren()
-        dlgOptions.MdiParent = Me
+        frmDocu.MdiParent = Me
         frmDocu.Show()
 
 
