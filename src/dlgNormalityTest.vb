@@ -427,7 +427,7 @@ Partial Public Class dlgNormalityTest
     Private Sub readSigLevel()
 
         On Error GoTo L1
-        sSigLevel = changePercent2Decimal(cboSigLevel.Text)
+        sSigLevel = changePercent2Decimal(cboSigLevel.Text, 0.05)
         ' Single values are compared with a tolerance rather than for equality. Any level other
         ' than 10% or 1%, including typed text, becomes 5%.
         If Math.Abs(sSigLevel - 0.1) < 0.0001 Then
