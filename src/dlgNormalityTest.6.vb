@@ -624,7 +624,6 @@ L0:
         If kN < 4 Then
             sTemp &= "    The number of data is too samll to run the test." & vbCrLf & vbCrLf
             sDocu &= sTemp
-            writeTheResults()
             Exit Sub
         End If
 
