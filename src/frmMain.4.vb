@@ -452,7 +452,7 @@ Partial Public Class frmMain
             initialJob()
             If Not isLegalData Then
                 dataFormat3a()
-            ElseIf Not isTwoGroup() Then
+            ElseIf Not isAtLeastThreeGroup() Then
                 dataFormat3a()
             ElseIf Not isEqualNoOfElement() Then
                 dataFormat3a()
