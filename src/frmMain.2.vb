@@ -9,6 +9,9 @@ Partial Public Class frmMain
     '*******quit programme
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
+        ' Application.Exit below raises this event once more (under Mono with no end); the first
+        ' call, or the Exit menu, has already saved everything.
+        If e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
         ' Settings and data are saved first, while the data and result windows still hold their
         ' contents.
         makeLastData()

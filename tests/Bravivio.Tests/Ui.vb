@@ -1,5 +1,4 @@
 Imports System.Threading
-Imports Bravivio.My
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -14,29 +13,27 @@ Module Ui
     Private appThread As Thread
 
     ''' <summary>The program's forms, as its own code names them.</summary>
-    Public ReadOnly Property Forms() As MyProject.MyForms
+    Public ReadOnly Property Forms() As My.MyProject.MyForms
         Get
-            Return MyProject.Forms
+            Return My.MyProject.Forms
         End Get
     End Property
 
     Public Sub Start()
         If main IsNot Nothing AndAlso Not main.IsDisposed Then Exit Sub
+        If appThread Is Nothing Then
+            ' The first start of a run is a first start of the program: no saved session.
+            File.Delete(Application.StartupPath & "\mylastset.ini")
+            File.Delete(Application.StartupPath & "\mylastjob.ini")
+        End If
         main = Nothing
-        appThread = New Thread(Sub() MyProject.Application.Run(New String() {}))
+        appThread = New Thread(Sub() My.MyProject.Application.Run(New String() {}))
         appThread.SetApartmentState(ApartmentState.STA)
         appThread.IsBackground = True
         appThread.Start()
         main = WaitFor(Function() Application.OpenForms.OfType(Of frmMain)().FirstOrDefault(Function(f) f.IsHandleCreated AndAlso f.Visible))
         ' frmMain_Load sets bRealKey last: the windows are ready then.
         WaitFor(Function() Run(Function() bRealKey))
-    End Sub
-
-    ''' <summary>Closes the main window as the user does and waits until the program has ended.</summary>
-    Public Sub Quit()
-        main.BeginInvoke(New Action(Sub() main.Close()))
-        appThread.Join(20000)
-        main = Nothing
     End Sub
 
     Public Sub Run(ByVal a As Action)
@@ -87,7 +84,7 @@ Module Ui
     ''' if one is given, and clicks the button (Open, Save or OK).
     ''' </summary>
     Public Sub AnswerDialog(ByVal fileName As String, ByVal button As String)
-        Dim dlg As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible))
+        Dim dlg As Form = Modal()
         dlg.Invoke(New Action(Sub()
                                   If fileName IsNot Nothing Then
                                       dlg.Controls.OfType(Of ComboBox)().First(Function(c) Not c.Text.Contains("(*.")).Text = fileName
@@ -96,6 +93,11 @@ Module Ui
                               End Sub))
         WaitFor(Function() dlg.IsDisposed OrElse Not dlg.Visible)
     End Sub
+
+    ''' <summary>The modal window that is open now (a file, font or message dialog).</summary>
+    Public Function Modal() As Form
+        Return WaitFor(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible))
+    End Function
 
     ''' <summary>Finds a control of a window by its type and text, at any depth.</summary>
     Public Function Find(Of T As Control)(ByVal parent As Control, Optional ByVal text As String = Nothing) As T
