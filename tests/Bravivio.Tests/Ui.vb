@@ -13,9 +13,9 @@ Module Ui
     Private appThread As Thread
 
     ''' <summary>The program's forms, as its own code names them.</summary>
-    Public ReadOnly Property Forms() As My.MyProject.MyForms
+    Public ReadOnly Property Forms() As Global.Bravivio.My.MyProject.MyForms
         Get
-            Return My.MyProject.Forms
+            Return Global.Bravivio.My.MyProject.Forms
         End Get
     End Property
 
@@ -27,7 +27,7 @@ Module Ui
             File.Delete(Application.StartupPath & "\mylastjob.ini")
         End If
         main = Nothing
-        appThread = New Thread(Sub() My.MyProject.Application.Run(New String() {}))
+        appThread = New Thread(Sub() Global.Bravivio.My.MyProject.Application.Run(New String() {}))
         appThread.SetApartmentState(ApartmentState.STA)
         appThread.IsBackground = True
         appThread.Start()
