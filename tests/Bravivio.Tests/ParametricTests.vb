@@ -10,8 +10,8 @@ Public Class ParametricTests
     Private Const W As String = "[W] = { 12 18 7 25 16 30 22 9 28 19 }"
 
     ''' <summary>
-    ''' Starts from the program's own number settings: another run may have left others in
-    ''' mylastset.ini, which the program reads at its start.
+    ''' Starts from the program's own number settings, whatever decimals an earlier test of the
+    ''' run chose.
     ''' </summary>
     Public Sub New()
         Ui.Run(Sub()
