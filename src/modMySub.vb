@@ -2354,6 +2354,7 @@ Errs:
                 dData(2, i) = dData(2, i) * sum
             Next
             dSum(2) = sum
+            dMean(2) = sum / iLess
         End If
     End Sub
 End Module
