@@ -754,22 +754,21 @@ setnow:
 
             initialJob()
 
-            ' handleDecimal runs before isLegalData is read, so the legality check sees the data
-            ' as handleDecimal leaves them.
-            handleDecimal()
-
             'still ok before make rank is needed, so we dont need make rank here
             If isLegalData = False Then
                 GoTo setnow
             End If
 
-            ' The ElseIf chain requires two groups of equal length with equal sums. It stops at
-            ' the first failing check, and every failure shows dataFormat2c.
+            ' The checks require two groups of equal length with equal sums. They stop at the
+            ' first failing check, and every failure shows dataFormat2c. handleDecimal reads group
+            ' 2, so it waits for the group checks.
             If isTwoGroup() = False Then
                 GoTo setnow
             ElseIf isEqualNoOfElement() = False Then
                 GoTo setnow
-            ElseIf isEqualSum() = False Then
+            End If
+            handleDecimal()
+            If isEqualSum() = False Then
                 GoTo setnow
             End If
 

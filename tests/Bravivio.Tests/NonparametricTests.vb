@@ -219,12 +219,16 @@ Public Class NonparametricTests
     <Fact>
     Public Sub DataThatFailTheChecks()
         Ui.Menu("{ 1 2 3 }", Function(m) m.MannWhitneyUTestToolStripMenuItem1)
-        Has(Ui.Results(), "TWO GROUPS OF DATA ARE REQUIRED!")
+        Has(Ui.Results(), "TWO GROUPS OF DATA ARE REQUIRED!", "DATA FORMAT FOR TWO INDEPENDENT GROUPS")
         Assert.False(IsOpen(Of dlgMannWhitneyU)())
         Ui.Menu("{ 1 2 3 }" & vbLf & "{ 4 5 }", Function(m) m.TwoSampleSignTestToolStripMenuItem1)
-        Has(Ui.Results(), "All groups must have the same number of elements!")
+        Has(Ui.Results(), "All groups must have the same number of elements!", "DATA FORMAT FOR GROUPS OF EQUAL SIZE")
+        ' Unequal sums, and one group alone.
         Ui.Menu("{ 18 22 20 40 }" & vbLf & "{ 20 20 20 20 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1)
+        Has(Ui.Results(), "DATA FORMAT FOR OBSERVED AND EXPECTED FREQUENCIES")
         Assert.False(IsOpen(Of dlgChiGood)())
+        Ui.Menu("{ 18 22 20 40 }", Function(m) m.ChiSquareGoodnessofFitTestToolStripMenuItem1)
+        Has(Ui.Results(), "DATA FORMAT FOR OBSERVED AND EXPECTED FREQUENCIES")
         Ui.Menu("{ 3 1.5 }" & vbLf & "{ 0 2 }", Function(m) m.FisherExactTestToolStripMenuItem)
         Has(Ui.Results(), "HOW TO USE THE FISHER EXACT TEST?")
         ' Four blocks of 3, 3, 3 and 4 values are not a balanced incomplete block design.
@@ -245,7 +249,7 @@ Public Class NonparametricTests
             "A'S(-1)A = 11.813797")
         ' Without a dot the shorter block fails the equal-length check.
         Ui.Menu("{ 3 4 5 }" & vbLf & "{ 3 4 }", Function(m) m.SkillingsMackTestToolStripMenuItem)
-        Has(Ui.Results(), "All groups must have the same number of elements!")
+        Has(Ui.Results(), "All groups must have the same number of elements!", "DATA FORMAT FOR BLOCKS WITH MISSING VALUES")
         Assert.False(IsOpen(Of dlgSkillingsMack)())
     End Sub
 
