@@ -216,11 +216,11 @@ Module modHelp
         sTmp &= " Two or more groups with the same number of values are       " & vbCrLf
         sTmp &= " needed. By default each group is one subject (block) and    " & vbCrLf
         sTmp &= " its k-th value is the result of treatment k; the dialog     " & vbCrLf
-        sTmp &= " can take each group as a treatment instead. A block may     " & vbCrLf
-        sTmp &= " miss some treatments (see the help of the test):            " & vbCrLf
+        sTmp &= " can take each group as a treatment instead. A treatment     " & vbCrLf
+        sTmp &= " missing in a block is written as a single dot:              " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= "    [Ann] = { 7 9 8 }                                        " & vbCrLf
-        sTmp &= "    [Bob] = { 6 5 7 }                                        " & vbCrLf
+        sTmp &= "    [Bob] = { 6 . 7 }                                        " & vbCrLf
         sTmp &= "    [Cal] = { 9 7 6 }                                        " & vbCrLf
         sTmp &= "    [Dan] = { 8 5 6 }                                        " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
