@@ -58,16 +58,20 @@ Public Class WindowTests
         Assert.True(Ui.Run(Function() code.richText.Font.Underline))
     End Sub
 
+    ''' <summary>Quits the program by a step of its own and waits until it has ended.</summary>
+    Private Shared Sub Quit(ByVal quitting As Action(Of frmMain))
+        Ui.Post(Sub() quitting(Ui.Forms.frmMain))
+        Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of frmMain)().Any())
+    End Sub
+
     <Fact>
-    Public Sub ExitSavesTheSessionAndTheNextStartReadsItBack()
+    Public Sub ClosingSavesTheSessionAndTheNextStartReadsItBack()
         Ui.Run(Sub()
                    Ui.Forms.frmCode.richText.Text = "[A] = { 1 2 }" & vbCrLf & "[B] = { 3 4 }"
                    iDeci = 3
                    Ui.Forms.frmDocu.Width = 420
                End Sub)
-        Ui.Post(Sub() Ui.Forms.frmMain.ExitToolStripMenuItem.PerformClick())
-        Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of frmMain)().Any())
-        Assert.Equal("[A] = { 1 2 }" & vbCrLf & "[B] = { 3 4 }", File.ReadAllText(Application.StartupPath & "\mylastjob.ini"))
+        Quit(Sub(m) m.Close())
         Dim saved() As String = File.ReadAllLines(Application.StartupPath & "\mylastset.ini")
         Assert.Equal(16, saved.Length)
         Assert.Equal("3", saved(2))
@@ -76,6 +80,13 @@ Public Class WindowTests
         Assert.Equal(3, iDeci)
         Assert.Equal(saved(9), CStr(Ui.Run(Function() Ui.Forms.frmDocu.Width)))
         Ui.Run(Sub() iDeci = 2)
+    End Sub
+
+    <Fact>
+    Public Sub FileExitSavesTheData()
+        Ui.Run(Sub() Ui.Forms.frmCode.richText.Text = "[C] = { 5 6 }")
+        Quit(Sub(m) m.ExitToolStripMenuItem.PerformClick())
+        Assert.Equal("[C] = { 5 6 }", File.ReadAllText(Application.StartupPath & "\mylastjob.ini"))
     End Sub
 
 End Class
