@@ -489,7 +489,7 @@ Module modHelpNonparametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO COUNT NOMINAL DATA?                                  " & vbCrLf
+        sTmp &= " HOW TO USE THE COUNT NOMINAL DATA?                          " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " Nominal data are names (words or codes). This counts how    " & vbCrLf
         sTmp &= " often each name appears in each data set, with its ratio.   " & vbCrLf

@@ -12,7 +12,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO FIND Z-VALUES?                                       " & vbCrLf
+        sTmp &= " HOW TO USE THE FIND Z-VALUES?                               " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " Z-values (standard scores) show how many standard           " & vbCrLf
         sTmp &= " deviations each value lies from the mean of its group:      " & vbCrLf
@@ -37,7 +37,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO TEST NORMALITY?                                      " & vbCrLf
+        sTmp &= " HOW TO USE THE NORMALITY TESTS?                             " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The normality tests check whether a sample comes from a     " & vbCrLf
         sTmp &= " normally distributed population (Ho: the data are normal).  " & vbCrLf
@@ -63,7 +63,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO FIND A CONFIDENCE INTERVAL FOR THE MEAN?             " & vbCrLf
+        sTmp &= " HOW TO USE THE CONFIDENCE INTERVAL FOR THE MEAN?            " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The confidence interval for the population mean is          " & vbCrLf
         sTmp &= " mean +/- t * SD / N^0.5 (or z instead of t when the normal  " & vbCrLf
@@ -86,7 +86,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO TEST A POPULATION MEAN?                              " & vbCrLf
+        sTmp &= " HOW TO USE THE TEST FOR A POPULATION MEAN?                  " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " Ho: the population mean is equal to a given value.          " & vbCrLf
         sTmp &= " Ha: it is not equal to, greater than or less than it.       " & vbCrLf
@@ -110,7 +110,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO FIND THE PEARSON CORRELATION?                        " & vbCrLf
+        sTmp &= " HOW TO USE THE PEARSON CORRELATION?                         " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The Pearson correlation coefficient r measures the linear   " & vbCrLf
         sTmp &= " relation of two variables measured in pairs, and a t-test   " & vbCrLf
@@ -133,7 +133,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO FIND A CONFIDENCE INTERVAL FOR THE SD?               " & vbCrLf
+        sTmp &= " HOW TO USE THE CONFIDENCE INTERVAL FOR THE SD?              " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The confidence interval for the population variance is      " & vbCrLf
         sTmp &= " ( (N-1)s^2 / Chi-Sq(a/2), (N-1)s^2 / Chi-Sq(1-a/2) ) with   " & vbCrLf
@@ -204,7 +204,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO USE BARTLETT'S TEST FOR VARIANCES?                   " & vbCrLf
+        sTmp &= " HOW TO USE THE BARTLETT'S TEST FOR VARIANCES?               " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " Bartlett's test checks Ho: all population variances are     " & vbCrLf
         sTmp &= " equal, with a chi-square statistic with k - 1 degrees of    " & vbCrLf
@@ -514,7 +514,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO TEST THE RANDOMNESS OF A SEQUENCE?                   " & vbCrLf
+        sTmp &= " HOW TO USE THE RANDOMNESS TEST FOR SEQUENCE?                " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The runs tests check Ho: the values occur in random order.  " & vbCrLf
         sTmp &= " Runs above and below the median and the mean are counted,   " & vbCrLf
@@ -581,7 +581,7 @@ Module modHelpParametric
         Dim sTmp As String = ""
 
         sTmp &= "                                                             " & vbCrLf
-        sTmp &= " HOW TO TEST THE RANDOMNESS OF TWO SAMPLES?                  " & vbCrLf
+        sTmp &= " HOW TO USE THE RANDOMNESS TEST FOR TWO SAMPLES?             " & vbCrLf
         sTmp &= "                                                             " & vbCrLf
         sTmp &= " The runs test for two samples (Wald-Wolfowitz) checks Ho:   " & vbCrLf
         sTmp &= " the two samples come from the same population. The values   " & vbCrLf

@@ -312,12 +312,12 @@ Public Class ParametricTests
                    Ui.Forms.frmDocu.richText.Text = "Help, please"
                    Ui.Forms.frmMain.PearsonCorrelationToolStripMenuItem.PerformClick()
                End Sub)
-        Assert.Contains(" HOW TO FIND THE PEARSON CORRELATION?", R())
+        Assert.Contains(" HOW TO USE THE PEARSON CORRELATION?", R())
         Assert.Null(OpenDialog())
         ' Pairs need groups of one size.
         Ui.Menu("[A] = { 1 2 3 }" & vbCrLf & "[B] = { 4 5 }", Function(m) m.PearsonCorrelationToolStripMenuItem)
         Assert.StartsWith("All groups must have the same number of elements!", R())
-        Assert.Contains(" HOW TO FIND THE PEARSON CORRELATION?", R())
+        Assert.Contains(" HOW TO USE THE PEARSON CORRELATION?", R())
         Assert.Null(OpenDialog())
         ' Data that fail a check show the data layout the handler names.
         Dim layout1 As String = Shown(AddressOf dataFormat1)
