@@ -401,7 +401,7 @@ Partial Public Class dlgNormalityTest
             ' G1 = sqrt(n(n - 1)) / (n - 2) * g1, so for n = 10 the factor is sqrt(90) / 8 =
             ' 1.186. G2 for n = 10 and g2 = 0 is 9 / 56 * 6 = 0.964.
             dSampleSkew = ((k * (k - 1)) ^ 0.5) / (k - 2) * dSkew
-            dSampleExcessKurt = (k - 1) / (k - 2) / (k - 3) * ((k + 1) * dExcessKurt + 6)
+            dSampleExcessKurt = (k - 1D) / (k - 2) / (k - 3) * ((k + 1) * dExcessKurt + 6)
         Catch ex As Exception
             dSampleSkew = dSkew
             dSampleExcessKurt = dKurt
@@ -521,8 +521,8 @@ Partial Public Class dlgNormalityTest
 
         Try
             ' SEK = sqrt(24n(n - 1)^2 / ((n - 2)(n - 3)(n + 3)(n + 5))), written as a chain of
-            ' divisions in Double. Example: n = 10 gives sqrt(19440 / 10920) = 1.334.
-            dSEK = 24 / (k - 2) * k / (k + 3) * (k - 1) / (k - 3) * (k - 1) / (k + 5)
+            ' divisions in Decimal (n = 3 throws). Example: n = 10 gives sqrt(19440 / 10920) = 1.334.
+            dSEK = 24D / (k - 2) * k / (k + 3) * (k - 1) / (k - 3) * (k - 1) / (k + 5)
             dSEK = dSEK ^ 0.5
         Catch ex As Exception
             dSEK = (24 / k) ^ 0.5

@@ -679,11 +679,11 @@ ErrorHandler:
             If dData(iGr, ichar) > dData(iGr, ichar + 1) Then
                 iKoko = iKoko + 1
                 iUpDown(iKoko) = 1
-                iN1 = iN1 + 1
+                iN2 = iN2 + 1
             ElseIf dData(iGr, ichar) < dData(iGr, ichar + 1) Then
                 iKoko = iKoko + 1
                 iUpDown(iKoko) = -1
-                iN2 = iN2 + 1
+                iN1 = iN1 + 1
             Else
             End If
         Next ichar

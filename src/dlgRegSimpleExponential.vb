@@ -177,7 +177,7 @@ Public Class dlgRegSimpleExponential
         For i = 1 To iLess
             dDataForReg(1, i) = dData(1, i)
 
-            If (dData(2, i) > 0) Then
+            If (dData(2, i) - dLower > 0) Then
                 dDataForReg(2, i) = Math.Log(dData(2, i) - dLower)
             Else
                 sDocu = sDocu + "y values in group 2 must be positive." & vbCrLf & vbCrLf
@@ -553,7 +553,7 @@ Public Class dlgRegSimpleExponential
             sTemp = sTemp & "    " & writeIntegerRight(4, i)
             sTemp = sTemp & writeStringRight(12, dData(1, i).ToString) & " "
             sTemp = sTemp & writeStringRight(12, dData(2, i).ToString)
-            sTemp = sTemp & writeDAR(16, 2.718281828459045# ^ dYp(i, 1)) & vbCrLf
+            sTemp = sTemp & writeDAR(16, dLower + 2.718281828459045# ^ dYp(i, 1)) & vbCrLf
         Next i
 
         sTemp = sTemp & "    ----"

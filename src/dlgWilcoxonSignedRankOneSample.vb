@@ -406,10 +406,10 @@ Public Class dlgWilcoxonSignedRankOneSample
 		
 		If iWhichAlt = 2 Then
 			' Tie-averaged sums can end in .5, but the distribution is summed over whole numbers.
-			' Floor keeps the upper tail inclusive and Ceiling does the same for the lower tail.
+			' Floor keeps the upper tail inclusive, and 1 - P(W <= Ceiling(T-) - 1) the lower one.
 			iW = System.Math.Floor(Tpositive)
 		ElseIf iWhichAlt = 3 Then 
-			iW = System.Math.Ceiling(Tnegative)
+			iW = System.Math.Ceiling(Tnegative) - 1
 		Else
 			iSmall = System.Math.Floor(dSmall)
 			iBig = System.Math.Ceiling(dBig)

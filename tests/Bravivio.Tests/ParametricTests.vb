@@ -219,6 +219,15 @@ Public Class ParametricTests
     End Sub
 
     <Fact>
+    Public Sub ExponentialRegressionWithANegativeMinimum()
+        Ui.Menu("[X] = { 1 2 3 4 5 6 }" & vbCrLf & "[Y] = { -2 0.5 4 9 17 30 }", Function(m) m.ExponentialToolStripMenuItem)
+        Ok(Of dlgRegSimpleExponential)(Sub(d) d.TextBoxLowerLimit.Text = "-5")
+        ' Least squares of ln(Y + 5) on X (every Y + 5 > 0); Yp = -5 + e ^ (A + B), -1.76 for X = 1.
+        Assert.Contains("Ln(Y + 5) = 0.692566 + 0.482411X", R())
+        Assert.Contains("-2           -1.76" & vbLf, R())
+    End Sub
+
+    <Fact>
     Public Sub MultipleLinearRegression()
         ClearGraph()
         Ui.Menu("[X1] = { 1 2 3 4 5 6 7 8 }" & vbCrLf & "[X2] = { 3 1 4 2 6 5 8 7 }" & vbCrLf & "[Y] = { 9 8 14 12 20 19 26 25 }",
@@ -249,6 +258,9 @@ Public Class ParametricTests
         Assert.Contains("P(RUN>=8) = 0.1667", s)
         ' Runs up and down: 10 runs, mu = 23 / 3, sigma = (163 / 90) ^ 0.5, p = 0.0829.
         Assert.Contains("P>|Z| = 0.0829", s)
+        ' 5 rises (12-15, 11-18, 14-19, 13-17, 10-20) and 6 falls.
+        Assert.Contains("Up    = 5", s)
+        Assert.Contains("Down  = 6", s)
     End Sub
 
     <Fact>
@@ -269,6 +281,17 @@ Public Class ParametricTests
         ' T- = 1 + 3 = 4; exact p = 2 * 7 / 1024; z = (51 - 27.5) / 96.25 ^ 0.5.
         Assert.Equal(0.013672, After("P(<=4 or >=51) ="), 0.000001)
         Assert.Equal(2.395342, After("Z = (51 - 27.5) / 9.810708 ="), 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub WilcoxonSignedRankTestOneSampleLessThan()
+        Ui.Menu("[A] = { 5.1 6.3 4.8 7.2 6.9 5.5 8.1 7.7 }", Function(m) m.WilcoxonSignedRankTestOneSampleToolStripMenuItem1)
+        Ok(Of dlgWilcoxonSignedRankOneSample)(Sub(d)
+                                                  d.txtHypoMedian.Text = "7.4"
+                                                  d.cboWhich.Text = "is less than"
+                                              End Sub)
+        ' T+ = 2 + 4 = 6; exact P(T+ <= 6 | n = 8) = 14 / 256, not below 0.05.
+        Assert.Contains("P(<=6) = 0.054688" & vbLf & vbLf & "    Fail to reject the null hypothesis", R())
     End Sub
 
     <Fact>
@@ -344,6 +367,10 @@ Public Class ParametricTests
         Assert.Contains("The number of data is too samll to run the test.", R())
         ' Shapiro-Wilk of 3 values, a = (-0.7071, 0, 0.7071): W = 0.5 * 2^2 / 2 = 1.
         Assert.Contains("W = (1.41)^2 / 2.00 = 1.0000", R())
+        ' n - 3 = 0: G2 and SEK fall back to g2 + 3 = 1.5 and (24 / 3) ^ 0.5, so Z = 0.53 and
+        ' JB = 3 * 1.5 ^ 2 / 24 = 0.28, p = e ^ (-0.28125 / 2).
+        Assert.Contains("Test Statistic (Z) = 1.50 / 2.83 = 0.53", R())
+        Assert.Contains("= 0.28" & vbLf & "    p  = 0.8688", R())
         ' Every value equal: no test.
         Ui.Menu("[A] = { 5 5 5 5 }", Function(m) m.NormalityTestToolStripMenuItem)
         Ok(Of dlgNormalityTest)()
