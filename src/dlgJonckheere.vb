@@ -364,15 +364,16 @@ Public Class dlgJonckheere
         Dim sTemp As String
         Dim sP As Integer, sQ As Integer
 
-        ' For every nonempty cell, P adds the counts strictly below it (larger value) and to its
-        ' right (later group). Cells in the same row or column are ties and enter neither P nor Q.
+        ' For every nonempty cell, P adds its count times the counts strictly below it (larger
+        ' value) and to its right (later group). Cells in the same row or column are ties and
+        ' enter neither P nor Q.
         sP = 0
         For i = 1 To iUniqueN - 1
             For j = 1 To iGroupSu - 1
                 If iCount(i, j) > 0 Then
                     For k = i + 1 To iUniqueN
                         For l = j + 1 To iGroupSu
-                            sP = sP + iCount(k, l)
+                            sP = sP + iCount(i, j) * iCount(k, l)
                         Next l
                     Next k
                 End If
@@ -387,7 +388,7 @@ Public Class dlgJonckheere
                 If iCount(i, j) > 0 Then
                     For k = i + 1 To iUniqueN
                         For l = 1 To j - 1
-                            sQ = sQ + iCount(k, l)
+                            sQ = sQ + iCount(i, j) * iCount(k, l)
                         Next l
                     Next k
                 End If

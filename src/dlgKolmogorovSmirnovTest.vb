@@ -441,8 +441,9 @@ Public Class dlgKolmogorovSmirnovTest
                     Next j
 
                     ' An arrangement counts toward the numerator when its largest gap is at least
-                    ' the observed dMax from findDmax.
-                    If dMaxNow < dMax Then
+                    ' the observed dMax from findDmax. The margin lets equal gaps computed another
+                    ' way count: |0 − 6/7| can come out 1 ulp below |1 − 1/7|.
+                    If dMaxNow < dMax - 0.000000001 Then
                     Else
                         dBunja = dBunja + 1.0R
                     End If
@@ -489,7 +490,7 @@ Public Class dlgKolmogorovSmirnovTest
             dSmirP2 = 1.0R
         ElseIf x < 1 Then
             myY = dE ^ (-1.0R * dA ^ 2.0R / 8.0R / (x ^ 2.0R))
-            dSmirP2 = 1.0R - (2.0R + dA) ^ 0.5R / x * (myY + myY ^ 9.0R + myY ^ 25.0R)
+            dSmirP2 = 1.0R - (2.0R * dA) ^ 0.5R / x * (myY + myY ^ 9.0R + myY ^ 25.0R)
         ElseIf x < 3.1 Then
             myY = dE ^ (-2.0R * (x ^ 2.0R))
             dSmirP2 = 2.0R * (myY - myY ^ 4.0R + myY ^ 9.0R - myY ^ 16.0R)

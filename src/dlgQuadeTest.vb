@@ -1050,10 +1050,10 @@ L0:
         For iTr = 1 To iTreat
             gr(iTr) = ""      '"": no treatment included so far
             For iTr2 = 1 To iTreat
-                ' Each treatment's candidate group lists every treatment whose signed difference
-                ' from it is below dPostC. This includes the treatment itself whenever dPostC is
+                ' Each treatment's candidate group lists every treatment whose difference from it
+                ' is below dPostC in size. This includes the treatment itself whenever dPostC is
                 ' positive.
-                If dPostTS(iTr, iTr2) < dPostC Then
+                If Math.Abs(dPostTS(iTr, iTr2)) < dPostC Then
                     gr(iTr) = gr(iTr) & "Tr" & iTr2 & " "
                 End If
             Next iTr2

@@ -407,10 +407,17 @@ Public Class dlgSiegelTukey
         Dim dZ As Double
         Dim mean1 As Single
         Dim s As String = ""
+        Dim sHalf As String = " + 0.5"
         mean1 = sRankSum(1)
         ' The mean of R1 is n1(N + 1)/2. With n1 = 3 and n2 = 4 (N = 8 in kNt + 1 terms, so N + 1
-        ' = 8), the mean is 12, and 0.5 is the continuity correction.
-        numerator = mean1 - iN1 * (kNt + 1) / 2 + 0.5
+        ' = 8), the mean is 12, and 0.5 is the continuity correction, taken toward the mean.
+        numerator = mean1 - iN1 * (kNt + 1) / 2
+        If numerator > 0 Then
+            numerator = numerator - 0.5
+            sHalf = " - 0.5"
+        Else
+            numerator = numerator + 0.5
+        End If
         ' The variance of R1 is n1 n2 (N + 1)/12. For 3 and 4 values this is 3*4*8/12 = 8, so the
         ' SD is about 2.83.
         denominator = (iN1 * iN2 * (kNt + 1) / 12) ^ 0.5
@@ -422,7 +429,7 @@ Public Class dlgSiegelTukey
         s = s + "    (N1 + N2 > 20 is recommended.)" + vbCrLf
         s = s + vbCrLf
         s = s + "    Numerator = " & CStr(mean1) & " - (" & CStr(iN1) & ")(" & CStr(iN1) & _
-                " + " & CStr(iN2) & " + 1) / 2 + 0.5 = " & writeDD(numerator) + vbCrLf
+                " + " & CStr(iN2) & " + 1) / 2" & sHalf & " = " & writeDD(numerator) + vbCrLf
         s = s + "    Denominator = ((" & CStr(iN1) & ")(" & CStr(iN2) & ")(" & _
             CStr(iN1) & " + " & CStr(iN2) & " + 1) / 12) ^ 0.5 = " & _
                 writeDD(denominator) + vbCrLf

@@ -209,7 +209,8 @@ Public Class dlgWilcoxonSignedRankOneSample
 		ReDim dRank(iEle)
 		
 		For i = 1 To iEle
-			dDiff(i) = dData(1, i) - dHypoMedian
+			' Rounding lets equal |D| tie: 12.2 - 10 and 10 - 7.8 differ in the last bit.
+			dDiff(i) = System.Math.Round(dData(1, i) - dHypoMedian, 10)
 			dAbsDiff(i) = System.Math.Abs(dDiff(i))
 		Next 
 		

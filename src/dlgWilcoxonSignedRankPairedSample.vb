@@ -145,8 +145,9 @@ Public Class dlgWilcoxonSignedRankPairedSample
 
         For i = 1 To iLess
             ' Zero differences are left out of iNr, iNp and iNn, so iNr is the effective sample
-            ' size used by the SDs and the exact test.
-            dD(i) = dData(2, i) - dData(1, i)
+            ' size used by the SDs and the exact test. Rounding lets equal differences tie:
+            ' 4.8 - 4.1 and 7.0 - 6.3 differ in the last bit.
+            dD(i) = System.Math.Round(dData(2, i) - dData(1, i), 10)
             If dD(i) > 0.0# Then
                 iNp = iNp + 1
                 iNr = iNr + 1

@@ -7,6 +7,7 @@ Public Class NonparametricTests
 
     Private Const Two As String = "[Female] = { 92 85 89 91 94 78 }" & vbLf & "[Male] = { 98 88 84 96 90 99 97 }"
     Private Const Three As String = "[A] = { 27 31 25 30 29 }" & vbLf & "[B] = { 33 35 30 36 }" & vbLf & "[C] = { 24 26 22 28 25 23 }"
+    Private Const Apart As String = "[A] = { 3.1 4.5 2.2 5.6 6.1 3.3 }" & vbLf & "[B] = { 7.2 8.1 5.5 9.0 6.6 7.7 8.8 }"
     Private Const Spread As String = "[A] = { 10 16 18 25 30 12 }" & vbLf & "[B] = { 19 20 21 18 22 17 }"
     Private Const SkillingsMack As String = "{ 3.2 4.1 3.8 4.3 }" & vbLf & "{ 3.1 3.9 3.4 . }" & vbLf & "{ 4.3 4.7 4.5 4.6 }" & vbLf & "{ 3.5 4.2 . 4.6 }" & vbLf & "{ 3.6 4.6 4.2 4.8 }"
     Private Const Durbin As String = "{ 3 5 2 . }" & vbLf & "{ 4 6 . 1 }" & vbLf & "{ 7 . 8 3 }" & vbLf & "{ . 9 6 4 }"
@@ -52,6 +53,14 @@ Public Class NonparametricTests
         Has(Test(Two, Function(m) m.KolmogorovSmirnovTestToolStripMenuItem, Function() Ui.Forms.dlgKolmogorovSmirnovTest.OK_Button,
                  Sub() Ui.Forms.dlgKolmogorovSmirnovTest.optTwoTailed.Checked = True),
             "Dmax = 0.571429", "Exact P(>= Dmax) = 252 / 1716 = 0.146853")
+        ' Dmax = 6/7: 14 of the C(13, 6) arrangements reach it, counted apart in integers.
+        Has(Test(Apart, Function(m) m.KolmogorovSmirnovTestToolStripMenuItem, Function() Ui.Forms.dlgKolmogorovSmirnovTest.OK_Button,
+                 Sub() Ui.Forms.dlgKolmogorovSmirnovTest.optTwoTailed.Checked = True),
+            "Exact P(>= Dmax) = 14 / 1716 = 0.008159")
+        ' Dmax = 4/9, x = 0.914659 < 1: 1 - (2 pi) ^ 0.5 / x * (y + y^9 + y^25), y = exp(-pi^2 / (8 x^2)).
+        Has(Test("[A] = { 12 15 15 18 20 22 22 25 30 }" & vbLf & "[B] = { 10 11 14 15 16 16 19 21 }", Function(m) m.KolmogorovSmirnovTestToolStripMenuItem,
+                 Function() Ui.Forms.dlgKolmogorovSmirnovTest.OK_Button, Sub() Ui.Forms.dlgKolmogorovSmirnovTest.optTwoTailed.Checked = True),
+            "P(>= Dmax) = 0.372811")
     End Sub
 
     <Fact>
@@ -74,6 +83,11 @@ Public Class NonparametricTests
         Has(Test("{ 72 80 65 78 84 70 75 81 }" & vbLf & "{ 75 86 67 77 91 78 79 86 }",
                  Function(m) m.WilcoxonSignedRankTestPairedSamplesToolStripMenuItem, Function() Ui.Forms.dlgWilcoxonSignedRankPairedSample.OK_Button),
             "P(<=1 or >=35) = 0.015625", "W' = sum of positive ranks = 35", "P(>|Z|) = 0.01729")
+        ' |4.1 - 4.8|, |3.8 - 3.1| and |7.0 - 6.3| tie at rank 5, as with the data times 10: W = 18, W' = 27.
+        Has(Test("[X] = { 1.2 2.5 3.1 4.8 5.0 6.3 7.7 8.1 }" & vbLf & "[Y] = { 1.0 2.9 3.8 4.1 5.9 7.0 7.2 9.5 }",
+                 Function(m) m.WilcoxonSignedRankTestPairedSamplesToolStripMenuItem, Function() Ui.Forms.dlgWilcoxonSignedRankPairedSample.OK_Button,
+                 Sub() Ui.Forms.dlgWilcoxonSignedRankPairedSample.cboWhich.Text = "is greater than"),
+            "W = |sum of signed rank| = 18", "P(<Z) = 0.889758", "W' = sum of positive ranks = 27", "P(<Z) = 0.896211")
     End Sub
 
     <Fact>
@@ -94,6 +108,10 @@ Public Class NonparametricTests
         Has(Test("[Low] = { 22 24 25 23 26 }" & vbLf & "[Middle] = { 25 27 29 28 }" & vbLf & "[High] = { 30 28 33 31 32 }",
                  Function(m) m.JonckheereTerpstraTestToolStripMenuItem1, Function() Ui.Forms.dlgJonckheere.OK_Button),
             "Z = 59 / (290.238095 ^ 0.5) = 3.463178", "P(>Z) = 0.000267", "Z = (62 - 32.5) / 72.916667 ^ 0.5 = 3.454686", "P(>Z) = 0.000276")
+        ' Repeated values within a group: 78 pairs rise and 1 falls, counted value by value.
+        Has(Test("[Low] = { 12 15 14 15 11 }" & vbLf & "[Mid] = { 15 17 16 19 15 18 }" & vbLf & "[High] = { 18 21 19 23 20 }",
+                 Function(m) m.JonckheereTerpstraTestToolStripMenuItem1, Function() Ui.Forms.dlgJonckheere.OK_Button),
+            "P = 78", "S = 78 - 1 = 77", "Z = 77 / (423.52381 ^ 0.5) = 3.741552")
     End Sub
 
     <Fact>
@@ -108,6 +126,10 @@ Public Class NonparametricTests
         Has(Test("{ 31 27 24 }" & vbLf & "{ 31 28 31 }" & vbLf & "{ 45 29 46 }" & vbLf & "{ 21 18 48 }" & vbLf & "{ 42 36 46 }",
                  Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button),
             "= 109.5", "= 57.1", "= 4.358779", "P(>F) = 0.052441")
+        ' Sums -22.5, -3.5, 5.5, 20.5; the post-hoc table marks Tr1 apart from all and Tr2 apart from Tr4.
+        Has(Test("[T1] = { 1.2 2.0 1.5 0.9 1.1 }" & vbLf & "[T2] = { 2.3 2.1 2.8 1.9 2.5 }" & vbLf & "[T3] = { 3.1 3.5 2.6 3.3 2.9 }" & vbLf & "[T4] = { 4.0 3.9 4.4 3.0 4.1 }",
+                 Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button, Sub() Ui.Forms.dlgQuadeTest.radioTreatment.Checked = True),
+            "Group 1: ( Tr1 )", "Group 2: ( Tr2, Tr3 )", "( Tr3, Tr4 )")
     End Sub
 
     <Fact>
@@ -136,6 +158,9 @@ Public Class NonparametricTests
         ' P(U <= 4) for n1 = n2 = 6 is 12 / 924.
         Has(Test(Spread, Function(m) m.SiegelTukeyTestToolStripMenuItem, Function() Ui.Forms.dlgSiegelTukey.OK_Button),
             "R1 = 25.5", "P(X <= 4) = 0.012987", "Z = -13 / 6.244998 = -2.081666")
+        ' R1 = 43 above its mean 42: the 0.5 is taken toward the mean.
+        Has(Test(Apart, Function(m) m.SiegelTukeyTestToolStripMenuItem, Function() Ui.Forms.dlgSiegelTukey.OK_Button),
+            "R1 = 43", "Numerator = 43 - (6)(6 + 7 + 1) / 2 - 0.5 = 0.5", "Z = 0.5 / 7 = 0.071429", "P(>Z) = 0.471528")
     End Sub
 
     <Fact>

@@ -269,6 +269,10 @@ Public Class ParametricTests
         ' T- = 1 + 3 = 4; exact p = 2 * 7 / 1024; z = (51 - 27.5) / 96.25 ^ 0.5.
         Assert.Equal(0.013672, After("P(<=4 or >=51) ="), 0.000001)
         Assert.Equal(2.395342, After("Z = (51 - 27.5) / 9.810708 ="), 0.000001)
+        ' |12.2 - 10| and |7.8 - 10| tie at rank 3.5: T+ = 30.5; z = (30.5 - 18) / 51 ^ 0.5.
+        Ui.Menu("[V] = { 12.2 7.8 13 15.3 11 16 14.1 8.5 }", Function(m) m.WilcoxonSignedRankTestOneSampleToolStripMenuItem1)
+        Ok(Of dlgWilcoxonSignedRankOneSample)(Sub(d) d.txtHypoMedian.Text = "10")
+        Assert.Equal(1.75035, After("Z = (30.5 - 18) / 7.141428 ="), 0.000001)
     End Sub
 
     <Fact>
