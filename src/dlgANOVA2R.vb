@@ -324,7 +324,7 @@ Public Class dlgANOVA2R
         dVT = 0
         For i As Integer = 1 To iRow
             For j As Integer = 1 To iCol
-                For k As Integer = 1 To iHigh
+                For k As Integer = 1 To iRowCol(i, j)
                     dVT = dVT + (dData2(i, j, k) - dMeanTot) ^ 2
                 Next
             Next

@@ -386,7 +386,7 @@ Public Class dlgChiHomogeneity
         dGValue = 0.0#
         For i = 1 To iRow
             For j = 1 To iCol
-                dGValue = dGValue + dDataForChi(i, j) * Math.Log(dDataForChi(i, j) / dExpectedData(i, j))
+                If dDataForChi(i, j) > 0 Then dGValue = dGValue + dDataForChi(i, j) * Math.Log(dDataForChi(i, j) / dExpectedData(i, j))
             Next j
         Next i
         ' G = 2 * sum(O * Ln(O / E)); the doubling is what makes it comparable to the ChiSq

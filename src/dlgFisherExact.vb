@@ -103,10 +103,7 @@ Public Class dlgFisherExact
             doFisher3By3()
             sayProb2()
         Else
-            ' Leaves the dialog open and skips writeTheResults, so nothing from this run reaches
-            ' the document.
             sayTooBigDimension()
-            Exit Sub
         End If
 
         writeTheResults()
@@ -338,7 +335,7 @@ Public Class dlgFisherExact
                 Else
                     dLeft += dT2
                 End If
-            ElseIf dT2 < dT1 Then
+            ElseIf dT2 <= dT1 * (1 + 1E-7) Then
                 sDocu &= " * " & vbCrLf
                 If iPosExact > 0 Then
                     dRight += dT2

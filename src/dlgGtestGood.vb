@@ -209,10 +209,9 @@ Public Class dlgGtestGood
 
         dGValue = 0
         For i = 1 To iCol
-            ' A zero observed count makes this term 0 * Log(0), which is NaN, and G then stays
-            ' NaN. A zero expected count gives a division by zero, which yields Infinity rather
-            ' than an exception.
-            dGValue += dChiData(1, i) * Math.Log(dChiData(1, i) / dChiData(2, i))
+            ' A zero observed count is skipped, as O * Ln(O / E) tends to 0. A zero expected count
+            ' gives a division by zero, which yields Infinity rather than an exception.
+            If dChiData(1, i) > 0 Then dGValue += dChiData(1, i) * Math.Log(dChiData(1, i) / dChiData(2, i))
         Next i
         ' G = 2 * Sum(O * Ln(O/E)). Example: O = 10 and E = 5 give 10 * Ln(2) ≈ 6.93, so that term
         ' adds about 13.86.

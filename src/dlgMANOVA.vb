@@ -1341,8 +1341,8 @@ Public Class dlgMANOVA
         Dim N As Object = iRow - 1
         Dim GrTot As Object = iTotalElement / iCol - iRow
         Df1 = iCol
-        ' Df1 starts at p and becomes g only when g − 1 exceeds p.
-        If N > Df1 Then Df1 = iRow
+        ' Df1 starts at p and becomes g − 1 only when g − 1 exceeds p.
+        If N > Df1 Then Df1 = N
         ' Df2 = (N − g) − Df1 + (g − 1). With 30 observations, 2 variables and 3 groups this is 27
         ' − 2 + 2 = 27, so F = θ × 27 / 2.
         Df2 = GrTot - Df1 + N

@@ -1026,7 +1026,7 @@ Module modMyFunction
     End Function
     Public Function isTwoByTwoSample() As Boolean
         isTwoByTwoSample = False
-        If iElement(1) = 2 And iElement(2) = 2 Then
+        If iGroupSu = 2 AndAlso iElement(1) = 2 AndAlso iElement(2) = 2 Then
             isTwoByTwoSample = True
         Else
             isTwoByTwoSample = False

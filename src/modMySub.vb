@@ -859,7 +859,7 @@ Module modMySub
         sDoc &= vbCrLf
         sDoc &= "  Mean"
         For j = 1 To iGroupSu
-            sDoc &= modMyFunction.writeDRight(iTotLength + 3, dMean(j))
+            sDoc &= modMyFunction.writeDAR(iTotLength + 3, dMean(j))
 
         Next j
 

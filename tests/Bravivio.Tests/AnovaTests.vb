@@ -68,6 +68,10 @@ Public Class AnovaTests
         Has(Job("[A] = { 23 25 21 27 24 } [B] = { 30 28 31 27 } [C] = { 22 20 25 23 21 24 }", Function(m) m.OneWayANOVAToolStripMenuItem1,
                 Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
             "F    = 52.716667 / 3.958333 = 13.317895", "P(>F) = 0.000898")
+        ' the data table's Mean row is rounded and right-aligned like the rows above it
+        Has(Job("[P1] = { 5.1 4.8 6.0 5.5 5.9 4.7 } [P2] = { 6.3 7.1 6.8 7.4 } [P3] = { 4.2 4.9 3.8 4.4 5.0 4.1 4.6 } [P4] = { 5.8 6.2 5.4 6.6 6.0 }",
+                Function(m) m.OneWayANOVAToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
+            "  Mean       5.33        6.9       4.43          6")
     End Sub
 
     <Fact>
@@ -80,6 +84,10 @@ Public Class AnovaTests
         Has(Job("[F][M] = { 90 88 78 84 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 79 }",
                 Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick()),
             "Interaction    1          121        121    10.12   0.0079", "Error         12        143.5")
+        ' cells of 3, 4, 4 and 3 values: total SS 212.93
+        Has(Job("[F][M] = { 90 88 78 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 }",
+                Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick()),
+            "Total         13       212.93")
     End Sub
 
     <Fact>
@@ -100,6 +108,8 @@ Public Class AnovaTests
     Public Sub McNemarAndCochranQ()
         Has(Job("[Yes] = { 20 10 } [No] = { 4 30 }", Function(m) m.McNemarTestToolStripMenuItem, Sub() Ui.Forms.dlgMcNemar.OK_Button.PerformClick()),
             "ChiSq = (10 - 4) ^ 2 / (10 + 4) = 2.571429", "P(>ChiSq) = 0.108809 > 0.05")
+        ' one group shows the layout help instead of failing
+        Has(Job("[A] = { 45 25 }", Function(m) m.McNemarTestToolStripMenuItem), "HOW TO USE THE McNEMAR TEST?")
         ' Q = 3 * 2 * 8 / 8 = 6, chi-square(2) tail e^-3 = 0.049787; the same with groups as treatments
         Has(Job("[S1] = { 1 1 0 } [S2] = { 1 1 1 } [S3] = { 0 1 0 } [S4] = { 0 1 0 } [S5] = { 1 1 0 }", Function(m) m.CochranQTestToolStripMenuItem,
                 Sub() Ui.Forms.dlgCochranQ.OK_Button.PerformClick()),
@@ -110,6 +120,18 @@ Public Class AnovaTests
                     Ui.Forms.dlgCochranQ.OK_Button.PerformClick()
                 End Sub),
             "Q = 3 * (3 - 1) * 8 / 8 = 6")
+    End Sub
+
+    <Fact>
+    Public Sub FisherExactTest()
+        ' scipy fisher_exact two-sided 0.047180: the table 9 3 / 4 10, as likely as the observed one, counts
+        Has(Job("[A] = { 3 9 } [B] = { 10 4 }", Function(m) m.FisherExactTestToolStripMenuItem, Sub() Ui.Forms.dlgFisherExact.OK_Button.PerformClick()),
+            "P( 9  3/ 4 10) = 0.0212  (2.12e-2) * ", "Two-sided P = 0.04718 < 0.05")
+        ' a 3 x 4 table is more than the test handles: OK says so and closes the dialog
+        Has(Job("[A] = { 1 2 0 3 } [B] = { 0 3 4 1 } [C] = { 2 2 1 0 }", Function(m) m.FisherExactTestToolStripMenuItem,
+                Sub() Ui.Forms.dlgFisherExact.OK_Button.PerformClick()),
+            "This version cannot handle 3 rows and 4 columns.")
+        Assert.False(Ui.Run(Function() Ui.Forms.frmMain.MdiChildren.Any(Function(f) TypeOf f Is dlgFisherExact)))
     End Sub
 
     <Fact>
@@ -124,6 +146,13 @@ Public Class AnovaTests
         Has(Job("[A] = { 40 30 30 } [B] = { 25 45 30 } [C] = { 35 35 30 }", Function(m) m.ChiSquareHomogeneityTestToolStripMenuItem,
                 Sub() Ui.Forms.dlgChiHomogeneity.OK_Button.PerformClick()),
             "= 6.681818", "P(>ChiSq) = 0.153689 > 0.05")
+        ' a zero count adds nothing to G, as O * Ln(O / E) tends to 0: G 6.981347, p 0.030480
+        Has(Job("[A] = { 10 0 5 } [B] = { 6 4 8 }", Function(m) m.ChiSquareHomogeneityTestToolStripMenuItem,
+                Sub()
+                    Ui.Forms.dlgChiHomogeneity.CheckBoxGTest.Checked = True
+                    Ui.Forms.dlgChiHomogeneity.OK_Button.PerformClick()
+                End Sub),
+            "= 6.981347", "P(>G) = 0.03048 < 0.05")
     End Sub
 
     <Fact>
@@ -132,6 +161,10 @@ Public Class AnovaTests
         Has(Job("[Observed] = { 30 50 20 } [Expected] = { 0.25 0.5 0.25 }", Function(m) m.GTestOfGoodnessOfFitToolStripMenuItem,
                 Sub() Ui.Forms.dlgGtestGood.OK_Button.PerformClick()),
             "Row 2 |       25       50       25 |    33.33", "= 2.013551", "P(>G) = 0.365395 > 0.05")
+        ' a zero observed count adds nothing: scipy power_divergence G = 25.536037, p 2.85e-6
+        Has(Job("[O] = { 0 12 18 } [E] = { 10 10 10 }", Function(m) m.GTestOfGoodnessOfFitToolStripMenuItem,
+                Sub() Ui.Forms.dlgGtestGood.OK_Button.PerformClick()),
+            "= 25.536037", "P(>G) = 2.85e-6 < 0.05")
         ' counts that do not add up to the observed total are refused
         Has(Job("[O] = { 30 50 20 } [E] = { 20 20 20 }", Function(m) m.GTestOfGoodnessOfFitToolStripMenuItem),
             "DATA FORMAT FOR OBSERVED AND EXPECTED FREQUENCIES")
@@ -156,6 +189,11 @@ Public Class AnovaTests
                 " [O][Math] = { 80 85 91 77 86 } [O][Lang] = { 86 80 75 90 84 }",
                 Function(m) m.AnalysisOfVarianceMANOVAToolStripMenuItem, Sub() Ui.Forms.dlgMANOVA.OK_Button.PerformClick()),
             "Wilk's Lambda = 60771.68 / 102654.466667 = 0.592002", "Test Statistic F = 1.648271", "P-value = 0.197853")
+        ' four groups, two variables: Roy's root 17.998382 with r = max(2, 4 - 1) = 3, F(3, 15) = 89.991908
+        Has(Job("[G1][Y1] = { 2.1 3.4 2.8 3.9 3.1 } [G1][Y2] = { 10.2 11.5 9.8 12.1 10.9 } [G2][Y1] = { 4.5 5.1 3.9 4.8 } [G2][Y2] = { 12.5 13.1 11.0 12.2 }" &
+                " [G3][Y1] = { 3.3 2.9 3.8 3.5 4.1 3.0 } [G3][Y2] = { 14.0 13.2 15.1 14.4 13.9 12.8 } [G4][Y1] = { 5.5 6.1 5.2 5.9 } [G4][Y2] = { 9.9 10.4 11.2 10.1 }",
+                Function(m) m.AnalysisOfVarianceMANOVAToolStripMenuItem, Sub() Ui.Forms.dlgMANOVA.OK_Button.PerformClick()),
+            "Roy's Largest Root       17.9984", "89.99       3      15")
     End Sub
 
     <Fact>
