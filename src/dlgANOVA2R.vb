@@ -322,10 +322,12 @@ Public Class dlgANOVA2R
 
     Private Sub findVariation()
         dVT = 0
+        dVE = 0
         For i As Integer = 1 To iRow
             For j As Integer = 1 To iCol
                 For k As Integer = 1 To iRowCol(i, j)
                     dVT = dVT + (dData2(i, j, k) - dMeanTot) ^ 2
+                    dVE = dVE + (dData2(i, j, k) - dMeanCell(i, j)) ^ 2
                 Next
             Next
         Next
@@ -346,9 +348,6 @@ Public Class dlgANOVA2R
                 (dMeanCell(i, j) - dMeanRow(i) - dMeanCol(j) + dMeanTot) ^ 2
             Next
         Next
-        ' The error sum of squares is the remainder after the row, column and interaction parts,
-        ' so SST = SSR + SSC + SSI + SSE holds by construction.
-        dVE = dVT - dVR - dVC - dVI
     End Sub
 
     Private Sub writeTitle()

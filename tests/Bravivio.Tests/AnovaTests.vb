@@ -84,10 +84,10 @@ Public Class AnovaTests
         Has(Job("[F][M] = { 90 88 78 84 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 79 }",
                 Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick()),
             "Interaction    1          121        121    10.12   0.0079", "Error         12        143.5")
-        ' cells of 3, 4, 4 and 3 values: total SS 212.93
+        ' cells of 3, 4, 4 and 3 values: total SS 212.93, within-cell error SS 128.08
         Has(Job("[F][M] = { 90 88 78 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 }",
                 Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick()),
-            "Total         13       212.93")
+            "Error         10       128.08", "Total         13       212.93")
     End Sub
 
     <Fact>
