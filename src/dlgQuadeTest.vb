@@ -1034,6 +1034,8 @@ L0:
         '
         Dim iTr As Integer
         Dim iTr2 As Integer
+        Dim iTr3 As Integer
+        Dim bJoin As Boolean
 
         Dim dum() As Boolean
         Dim gr() As String
@@ -1050,10 +1052,14 @@ L0:
         For iTr = 1 To iTreat
             gr(iTr) = ""      '"": no treatment included so far
             For iTr2 = 1 To iTreat
-                ' Each treatment's candidate group lists every treatment whose difference from it
-                ' is below dPostC in size. This includes the treatment itself whenever dPostC is
-                ' positive.
-                If Math.Abs(dPostTS(iTr, iTr2)) < dPostC Then
+                ' Each treatment's candidate group lists every treatment whose difference from it,
+                ' and from each one listed before, is below dPostC in size, so that no two treatments
+                ' of a group differ. This includes the treatment itself whenever dPostC is positive.
+                bJoin = Math.Abs(dPostTS(iTr, iTr2)) < dPostC
+                For iTr3 = 1 To iTr2 - 1
+                    If InStr(gr(iTr), "Tr" & iTr3 & " ") > 0 AndAlso Math.Abs(dPostTS(iTr3, iTr2)) >= dPostC Then bJoin = False
+                Next iTr3
+                If bJoin Then
                     gr(iTr) = gr(iTr) & "Tr" & iTr2 & " "
                 End If
             Next iTr2

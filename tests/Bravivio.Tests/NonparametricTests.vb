@@ -126,10 +126,12 @@ Public Class NonparametricTests
         Has(Test("{ 31 27 24 }" & vbLf & "{ 31 28 31 }" & vbLf & "{ 45 29 46 }" & vbLf & "{ 21 18 48 }" & vbLf & "{ 42 36 46 }",
                  Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button),
             "= 109.5", "= 57.1", "= 4.358779", "P(>F) = 0.052441")
-        ' Sums -22.5, -3.5, 5.5, 20.5; the post-hoc table marks Tr1 apart from all and Tr2 apart from Tr4.
-        Has(Test("[T1] = { 1.2 2.0 1.5 0.9 1.1 }" & vbLf & "[T2] = { 2.3 2.1 2.8 1.9 2.5 }" & vbLf & "[T3] = { 3.1 3.5 2.6 3.3 2.9 }" & vbLf & "[T4] = { 4.0 3.9 4.4 3.0 4.1 }",
-                 Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button, Sub() Ui.Forms.dlgQuadeTest.radioTreatment.Checked = True),
-            "Group 1: ( Tr1 )", "Group 2: ( Tr2, Tr3 )", "( Tr3, Tr4 )")
+        ' Sums -22.5, -3.5, 5.5, 20.5; the post-hoc table marks Tr1 apart from all and Tr2 apart from Tr4,
+        ' so no group holds both Tr2 and Tr4.
+        Dim r As String = Test("[T1] = { 1.2 2.0 1.5 0.9 1.1 }" & vbLf & "[T2] = { 2.3 2.1 2.8 1.9 2.5 }" & vbLf & "[T3] = { 3.1 3.5 2.6 3.3 2.9 }" & vbLf & "[T4] = { 4.0 3.9 4.4 3.0 4.1 }",
+                 Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button, Sub() Ui.Forms.dlgQuadeTest.radioTreatment.Checked = True)
+        Has(r, "Group 1: ( Tr1 )", "Group 2: ( Tr2, Tr3 )", "Group 3: ( Tr3, Tr4 )")
+        Assert.DoesNotContain("Group 4", r)
     End Sub
 
     <Fact>
