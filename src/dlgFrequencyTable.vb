@@ -3,7 +3,7 @@ Imports System.Convert
 
 Public Class dlgFrequencyTable
 
-    Dim sInterval As Single
+    Dim sInterval As Double
     Dim iDeciPosition As Integer
     Dim iDeciLength As Integer
     Dim sStart As Double
@@ -38,7 +38,7 @@ Public Class dlgFrequencyTable
 
         sIntervalDefault = findLessTen(dMax(1), dMin(1))
         sIntervalDefault2 = sIntervalDefault
-        ' readInterval parses with IsNumeric and CSng, which follow the current culture, so the
+        ' readInterval parses with IsNumeric and CDbl, which follow the current culture, so the
         ' default must use the comma here.
         If isDecimalComma = True Then
             sIntervalDefault2 = Replace(sIntervalDefault, ".", ",")
@@ -93,9 +93,9 @@ Public Class dlgFrequencyTable
             readDecimal()
             findMaxLength(i)
 
-            ' Equals the howManyInterval from findLastValue, up to rounding. Min 3, max 27 and
-            ' width 10 give start 0, last 30 and 3 classes.
-            iHowManyCat = Int((sLast - sStart) / sInterval)
+            ' Equals the howManyInterval from findLastValue. Min 3, max 27 and width 10 give start
+            ' 0, last 30 and 3 classes.
+            iHowManyCat = Int(Round((sLast - sStart) / sInterval, 10))
 
             makeZero(iHowManyCat)
             findFrequency(i)
@@ -131,7 +131,7 @@ Public Class dlgFrequencyTable
             ' and class counts would divide by zero.
             postiveOrNot = CDbl(readIn) > 0
             If postiveOrNot = True Then
-                sInterval = CSng(readIn)
+                sInterval = CDbl(readIn)
             Else
                 sDocu = sDocu & "    ! Interval must be a positive number. Now it is set as 10."
                 errorWhenReadIn = True
@@ -208,7 +208,7 @@ Public Class dlgFrequencyTable
 
         ' The +1 puts the maximum inside the last half-open class. Max 30 from start 0 with width
         ' 10 needs classes up to 40.
-        howManyInterval = Int((dMax(i) - sStart) / sInterval) + 1
+        howManyInterval = Int(Round((dMax(i) - sStart) / sInterval, 10)) + 1
         sLast = sStart + sInterval * howManyInterval
     End Sub
 
@@ -240,8 +240,9 @@ Public Class dlgFrequencyTable
 
         For j = 1 To iElement(i)
             ' Zero-based floor index. A value equal to a class's upper bound falls into the next
-            ' class, matching the "<= X <" labels.
-            iCat = Int((dData(i, j) - sStart) / sInterval)
+            ' class, matching the "<= X <" labels. Rounded first: (1.4 - 1) / 0.2 alone is
+            ' 1.9999999999999996.
+            iCat = Int(Round((dData(i, j) - sStart) / sInterval, 10))
             iFrequency(iCat) += 1
         Next j
     End Sub

@@ -4,13 +4,15 @@ Public Class dlgGrouping
                                 ByVal e As System.EventArgs) Handles OK_Button.Click
         DialogResult = Windows.Forms.DialogResult.OK
         iSubGroup = Val(txtSubGroup.Text)
-        ' Val yields 0 for non-numeric text, so any entry outside 1 to the first group's count
+        ' Val yields 0 for non-numeric text, so any entry outside 1 to the count of some group
         ' falls back to 2 subgroups.
-        If iSubGroup < 1 Or iSubGroup > iElement(1) Then iSubGroup = 2
+        Dim i As Integer
+        For i = 1 To iGroupSu
+            If iSubGroup < 1 Or iSubGroup > iElement(i) Then iSubGroup = 2
+        Next i
 
         sDocu = sDocu & "GROUPING INTO " & iSubGroup & " SUBGROUPS" & vbNewLine & vbNewLine
 
-        Dim i As Integer
         For i = 1 To iGroupSu
             makeRowSubgroup(i)
             makeColSubgroup(i)

@@ -175,7 +175,7 @@ Public Class dlgHistogram
             ' This gives the number of classes. For example, start 0, step 10 and max 95 give
             ' Int(10.5) = 10. Because dStart <= dMin, the largest value lands at index iKesu - 1
             ' at most.
-            iKesu = Int((dMax(iGroupNumber) - dStart + dStep) / dStep)
+            iKesu = Int(Math.Round((dMax(iGroupNumber) - dStart + dStep) / dStep, 10))
 
             If iKesu < 1 Then
                 iKesu = 1
@@ -202,7 +202,9 @@ Public Class dlgHistogram
 
 
         For d = 1 To iElement(iGr)
-            iLokasi = Int((dData(iGr, d) - dStart) / dStep)
+            ' Rounded first, so a value on a class edge opens its class: (1.4 - 1) / 0.2 alone is
+            ' 1.9999999999999996.
+            iLokasi = Int(Math.Round((dData(iGr, d) - dStart) / dStep, 10))
             ' Values below dStart are dropped instead of giving a negative index.
             If iLokasi >= 0 Then
                 iFreq(iLokasi) += 1

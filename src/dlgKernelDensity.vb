@@ -126,13 +126,11 @@ Public Class dlgKernelDensity
         If iGraphSize < 200 Then iGraphSize = 200
         If iGraphSize > 600 Then iGraphSize = 600
 
-        Try
-            ' Val returns 0 for empty text, which is what the box holds in automatic mode. The
-            ' value is then replaced by each kernel routine.
-            dBandwidth = Val(txtBandwidth.Text)
-        Catch ex As Exception
-            dBandwidth = 1.06 * dSampleSD(1) * iLess ^ (-0.2)
-        End Try
+        ' Val returns 0 for empty text, which is what the box holds in automatic mode, and for text
+        ' that is not a number. A bandwidth that is not positive takes the rule of thumb; in
+        ' automatic mode each kernel routine then replaces it.
+        dBandwidth = Val(txtBandwidth.Text)
+        If dBandwidth <= 0 Then dBandwidth = 1.06 * dSampleSD(1) * iLess ^ (-0.2)
 
         If Me.CheckBoxGraphic.Checked = True Then
             bGraphicMode = True

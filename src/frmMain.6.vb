@@ -338,6 +338,7 @@ Here:       howSimpleLogisticRegression()
     Private Sub ViewResultWindowToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewResultWindowToolStripMenuItem1.Click
 
         unloadChildren()
+        frmDocu.MdiParent = Me
         frmDocu.Show()
 
     End Sub

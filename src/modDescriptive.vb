@@ -222,7 +222,7 @@ Module modDescriptive
         If dMode(i, 0) > 0 Then
             For iMode = 1 To dMode(i, 0)
                 If iMode = dMode(i, 0) Then
-                    sTemp += dMode(i, iMode)
+                    sTemp &= dMode(i, iMode)
                 Else
                     sTemp += dMode(i, iMode) & ", "
                 End If

@@ -345,6 +345,19 @@ Public Class AnovaTests
     End Sub
 
     <Fact>
+    Public Sub ViewResultWindowAfterClosingIt()
+        ' Closed, shown again by View Result Window and closed again, the Results window must not
+        ' paint after it is gone: that exception ended the program.
+        Dim m As frmMain = Ui.Run(Function() Ui.Forms.frmMain)
+        Ui.Run(Sub() Ui.Forms.frmDocu.Close())
+        Ui.Run(Sub() m.ViewResultWindowToolStripMenuItem1.PerformClick())
+        Ui.Run(Sub() Ui.Forms.frmDocu.Close())
+        Threading.Thread.Sleep(500)
+        Assert.False(m.IsDisposed)
+        Has(Job("[A] = { 1 2 3 4 10 }", Function(f) f.BasicToolStripMenuItem), "Mean = 20 / 5 = 4")
+    End Sub
+
+    <Fact>
     Public Sub HelpMenu()
         Has(Job("", Function(m) m.HowToUseToolStripMenuItem), "HOW TO USE THE BRAVIVIO?")
         Has(Job("", Function(m) m.AboutBravivioToolStripMenuItem), "Bravivio v3.6")

@@ -78,6 +78,20 @@ Public Class DescriptiveTests
     End Sub
 
     <Fact>
+    Public Sub DivideRawDataLaterGroupShorterThanTheSubgroups()
+        Ui.Menu("[A] = { 1 2 3 4 5 6 7 8 9 10 }" & vbCrLf & "[B] = { 20 30 40 }", Function(m) m.GroupingDataToolStripMenuItem)
+        Ui.Run(Sub()
+                   Ui.Forms.dlgGrouping.txtSubGroup.Text = "4"
+                   Ui.Forms.dlgGrouping.OK_Button.PerformClick()
+               End Sub)
+        Dim s As String = R()
+        ' B has only 3 values, so 4 subgroups fall back to 2 for every group.
+        Assert.Contains("GROUPING INTO 2 SUBGROUPS", s)
+        Assert.Contains("GROUP 1, TYPE A " & vbLf & "{ 1 2 3 4 5 }" & vbLf & "{ 6 7 8 9 10 }", s)
+        Assert.Contains("GROUP 2, TYPE B " & vbLf & "{ 20 40 }" & vbLf & "{ 30 }", s)
+    End Sub
+
+    <Fact>
     Public Sub RandomSampleKeepsTheOriginalOrder()
         Dim values As Integer() = {62, 75, 81, 68, 94, 77, 85, 73, 88, 79}
         Ui.Menu(A, Function(m) m.RandomSampleToolStripMenuItem)
@@ -144,6 +158,12 @@ Public Class DescriptiveTests
     End Sub
 
     <Fact>
+    Public Sub BasicStatisticsWithAMode()
+        Ui.Menu("[A] = { 62 75 81 90 55 75 68 }", Function(m) m.BasicToolStripMenuItem)
+        Assert.Contains("    Mode = 75" & vbLf, R())
+    End Sub
+
+    <Fact>
     Public Sub DotPlotTextAndGraph()
         Ui.Menu(AB, Function(m) m.DotPlotToolStripMenuItem)
         ClearGraph()
@@ -202,6 +222,20 @@ Public Class DescriptiveTests
     End Sub
 
     <Fact>
+    Public Sub FrequencyTableDecimalWidthKeepsEveryValue()
+        Ui.Menu("[X] = { 1.05 1.1 1.23 1.4 1.41 1.6 1.79 1.8 2.0 }", Function(m) m.ToolStripMenuItem8)
+        Ui.Run(Sub()
+                   Ui.Forms.dlgFrequencyTable.cboInterval.Text = "0.2"
+                   Ui.Forms.dlgFrequencyTable.OK_Button.PerformClick()
+               End Sub)
+        Dim s As String = R()
+        ' Six classes from 1.0; counted with exact fractions (python): 2 1 2 2 1 1.
+        Assert.Contains("    1.2 <= X < 1.4     1    0.1111", s)
+        Assert.Contains("    1.4 <= X < 1.6     2    0.2222", s)
+        Assert.Contains("    2.0 <= X < 2.2     1    0.1111        2.10         9      1.0000", s)
+    End Sub
+
+    <Fact>
     Public Sub HistogramTextAndGraph()
         Ui.Menu(A, Function(m) m.HistogramToolStripMenuItem)
         ClearGraph()
@@ -218,6 +252,21 @@ Public Class DescriptiveTests
         Assert.Contains("    70.0 <= X <   80.0 |****" & Space(56) & "|   4", s)
         Assert.Contains("    90.0 <= X <  100.0 |*" & Space(59) & "|   1", s)
         Assert.True(Drawn())
+    End Sub
+
+    <Fact>
+    Public Sub HistogramValueOnAClassEdgeGoesUp()
+        Ui.Menu("[D] = { 1.0 1.1 1.2 1.3 1.4 1.45 1.6 1.6 1.7 1.8 2.0 2.1 }", Function(m) m.HistogramToolStripMenuItem)
+        Ui.Run(Sub()
+                   Ui.Forms.dlgHistogram.txtStart.Text = "1"
+                   Ui.Forms.dlgHistogram.cboInterval.Text = "0.2"
+                   Ui.Forms.dlgHistogram.OK_Button.PerformClick()
+               End Sub)
+        Dim s As String = R()
+        ' Counted with exact fractions (python): 2 2 2 3 1 2, as 1.2, 1.4 and 1.6 open their classes.
+        Assert.Contains("     1.0 <= X <    1.2 |**" & Space(58) & "|   2", s)
+        Assert.Contains("     1.2 <= X <    1.4 |**" & Space(58) & "|   2", s)
+        Assert.Contains("     1.4 <= X <    1.6 |**" & Space(58) & "|   2", s)
     End Sub
 
     <Fact>
@@ -243,6 +292,18 @@ Public Class DescriptiveTests
         Assert.Contains("      0.042 +", epan)
         Assert.True(Drawn(0, 700))
         Assert.True(Drawn(701, 1329))
+    End Sub
+
+    <Fact>
+    Public Sub KernelDensityManualBandwidthNotANumber()
+        Ui.Menu(A, Function(m) m.KernelDensityEstimationToolStripMenuItem)
+        Ui.Run(Sub()
+                   Ui.Forms.dlgKernelDensity.radioManual.Checked = True
+                   Ui.Forms.dlgKernelDensity.txtBandwidth.Text = "abc"
+                   Ui.Forms.dlgKernelDensity.OK_Button.PerformClick()
+               End Sub)
+        ' Falls back to the rule of thumb 1.06 s n^-0.2, as in automatic mode.
+        Assert.Contains("Bandwidth = 6.327678", R())
     End Sub
 
     <Fact>
