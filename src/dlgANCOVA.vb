@@ -962,6 +962,7 @@ Public Class dlgANCOVA
         ' Each column is one forty-eighth of the range. With a Y range of 0 to 48, d0 = 1 and
         ' column G3 covers [G3 - 0.5, G3 + 0.5), so a Q1 of 10.3 lands in column 10.
         d0 = CDbl((totalMax - totalMin) / 48)
+        If d0 = 0 Then d0 = 1
 
         d3 = CDbl(totalMin)
         For G3 = 0 To 48
@@ -973,7 +974,7 @@ Public Class dlgANCOVA
             If dSpotQuartile(G1, kY, 3) >= d1 And dSpotQuartile(G1, kY, 3) < d2 Then iSector(4) = G3 '75% Quartile
             If dSpotQuartile(G1, kY, 4) >= d1 And dSpotQuartile(G1, kY, 4) < d2 Then iSector(5) = G3 'maximum point
             ' The column found here is where the treatment mean is marked with "*".
-            If dSpotMean(G1, kY) > d1 And dSpotMean(G1, kY) < d2 Then
+            If dSpotMean(G1, kY) >= d1 And dSpotMean(G1, kY) < d2 Then
                 iMedianPosition = G3
             End If
         Next G3
