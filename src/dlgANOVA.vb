@@ -601,7 +601,7 @@ Public Class dlgANOVA
                     Next
 
                     ' if the last ID is part of current ID, then ignore it
-                    If sLastID.Contains(sGroupList) Then
+                    If (" " + sLastID).Contains(" " + sGroupList) Then
                         ' do nothing
                     Else
                         s += "   ( " + sGroupList + ")" + vbCrLf
@@ -641,7 +641,7 @@ Public Class dlgANOVA
                     Next
 
                     ' if the last ID is part of current ID, then ignore it
-                    If sLastID.Contains(sGroupList) Then
+                    If (" " + sLastID).Contains(" " + sGroupList) Then
                         ' do nothing
                     Else
                         s += "   ( " + sGroupList + ")" + vbCrLf
@@ -679,6 +679,8 @@ Public Class dlgANOVA
             .PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
             .PictureBox1.Height = 1000
 
+            If g IsNot Nothing Then g.Dispose()
+            If b IsNot Nothing Then b.Dispose()
             b = New Bitmap(.PictureBox1.Width, .PictureBox1.Height)
             g = Graphics.FromImage(b)
             .PictureBox1.Image = b
