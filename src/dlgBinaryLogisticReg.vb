@@ -421,7 +421,7 @@ Public Class dlgBinaryLogisticReg
                 iXcoor = cWide
                 iYcoor = cHigh
             End If
-            iStar(iYcoor, iXcoor) = iStar(iYcoor, iXcoor) + 1
+            If iXcoor >= 0 Then iStar(iYcoor, iXcoor) = iStar(iYcoor, iXcoor) + 1
         Next i
 
         For j = 0 To cHigh
@@ -663,6 +663,8 @@ ErrorGraphing:
         ' later drawing lands on this image.
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = 1000
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
@@ -719,8 +721,8 @@ ErrorGraphing:
         For i = 0 To midWide
             X = dMinDomain + i * fxStep
             fYvalue = 1 / (1 + Math.E ^ (-1 * dBeta(1, 1) - dBeta(2, 1) * X))
-            x2 = (X - dMinDomain) / fX * midWide
-            y2 = midWide - ((fYvalue - dMin(2)) / fY * midWide)   'Y is upside down figuring pixel to mark
+            x2 = (X - dMinDomain) / fxStep
+            y2 = midWide - ((fYvalue - dMin(2)) / fyStep)   'Y is upside down figuring pixel to mark
             g.FillEllipse(Brushes.Blue, midXo + x2 - 1, midYo + y2 - 1, 2, 2)
         Next
 
