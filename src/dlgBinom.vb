@@ -209,6 +209,12 @@ Public Class dlgBinom
         dMean = iNum * sngProb
         dVari = iNum * sngProb * (1 - sngProb)
         dStan = Math.Sqrt(dVari)
+        If dStan = 0 Then
+            sDocu &= "NORMAL APPROXIMATION" & vbCrLf & vbCrLf
+            sDocu &= "    Normal approximation cannot be calculated because the standard deviation is 0." & vbCrLf
+            sDocu &= vbCrLf & vbCrLf
+            Exit Sub
+        End If
         dPconti = 0
 
         ' Continuity correction widens each bound by 0.5, except that the ends 0 and n are kept as
