@@ -69,16 +69,26 @@ Public Class dlgBoxAndWhiskers
     End Sub
     
     Private Sub graphReady()
-        ' Width follows the primary screen; height is fixed at 2000 so the outlier plots, offset
-        ' by 1000, fit on the same bitmap.
+        ' Width follows the primary screen; height is at least 2000 so the outlier plots, offset
+        ' by 1000, fit on the same bitmap, and grows to hold the vertical outlier plot and its names.
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
-        frmGraph.PictureBox1.Height = 2000
+        frmGraph.PictureBox1.Height = Math.Max(2000, 1140 + iGroupSu * 30 + iBoxWhiskerSize + 25 + longestGroupNameLength())
+        Dim oldImage As Image = frmGraph.PictureBox1.Image
+        If g IsNot Nothing Then g.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         ' Associate the Bitmap b with the PictureBox1
         frmGraph.PictureBox1.Image = b
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         g.Clear(Color.White)
     End Sub
+    Private Function longestGroupNameLength() As Integer
+        Dim i As Integer, iLen As Integer
+        For i = 1 To iGroupSu
+            iLen = Math.Max(iLen, TextRenderer.MeasureText(sGroupName(i), dFont).Width)
+        Next i
+        Return iLen
+    End Function
     Private Sub graphBoxWhiskersAll()
         Dim i As Integer, kkk As Integer
         ' The local b shadows the Bitmap b created in graphReady; here it is only the y of the
@@ -124,9 +134,10 @@ Public Class dlgBoxAndWhiskers
         a = 80 : b = 20
         xWidth = iBoxWhiskerSize  '***
         totalSpan = dTotMax - dTotMin
+        If totalSpan = 0 Then totalSpan = 1
         ' Maps a value to a pixel as a + (value - totalMin) / span * size, rounded to an integer.
         ' With range 0-100 and size 240, the value 25 lands at 80 + 60 = 140. The span comes from
-        ' dTotMax - dTotMin, which callers also pass in, and must be greater than zero.
+        ' dTotMax - dTotMin, which callers also pass in; a zero span is taken as 1.
         xMin = ((dMin(i) - totalMin) / totalSpan * xWidth) + a
         xFirstQ = ((dQuartile(i, 1) - totalMin) / totalSpan * xWidth) + a
         xSecondQ = ((dQuartile(i, 2) - totalMin) / totalSpan * xWidth) + a
@@ -146,6 +157,8 @@ Public Class dlgBoxAndWhiskers
         g.FillRectangle(Brushes.Black, xMean - 2, yPosition + 8, 4, 4)
 
         g.DrawString(sGroupName(i), dFont, dColor, a + iBoxWhiskerSize + 25, yPosition, dFormat)
+        kBlack.Dispose()
+        kBlue.Dispose()
 
     End Sub
     Private Sub graphBoxWhiskersAllVertical()
@@ -191,6 +204,7 @@ Public Class dlgBoxAndWhiskers
         a = 140 + iGroupSu * 30
         b = 20 'kkk
         totalSpan = dTotMax - dTotMin
+        If totalSpan = 0 Then totalSpan = 1
         ' Simplifies to a + size - fraction * size, so totalMin lands at a + size and totalMax at
         ' a, putting larger values higher. With 4 groups and size 240, a = 260, the minimum sits
         ' at y = 500 and the maximum at y = 260.
@@ -220,6 +234,8 @@ Public Class dlgBoxAndWhiskers
         dFormat.FormatFlags = StringFormatFlags.DirectionVertical
         g.DrawString(sGroupName(i), dFont, dColor, xPosition, a + iBoxWhiskerSize + 25, dFormat)
         dFormat.FormatFlags = StringFormatFlags.DisplayFormatControl
+        kBlack.Dispose()
+        kBlue.Dispose()
     End Sub
 
     Private Sub graphBoxWhiskersAllWithOutlier()
@@ -264,6 +280,7 @@ Public Class dlgBoxAndWhiskers
         a = 80 : b = 20
         xWidth = iBoxWhiskerSize  '***
         totalSpan = dTotMax - dTotMin
+        If totalSpan = 0 Then totalSpan = 1
         xFirstQ = ((dQuartile(i, 1) - totalMin) / totalSpan * xWidth) + a
         xSecondQ = ((dQuartile(i, 2) - totalMin) / totalSpan * xWidth) + a
         xThirdQ = ((dQuartile(i, 3) - totalMin) / totalSpan * xWidth) + a
@@ -310,6 +327,8 @@ Public Class dlgBoxAndWhiskers
         g.FillRectangle(Brushes.Black, xMean - 2, yPosition + 8, 4, 4)
 
         g.DrawString(sGroupName(i), dFont, dColor, a + iBoxWhiskerSize + 25, yPosition, dFormat)
+        kBlack.Dispose()
+        kBlue.Dispose()
 
     End Sub
 
@@ -353,6 +372,7 @@ Public Class dlgBoxAndWhiskers
         a = 1140 + iGroupSu * 30
         b = 20 'kkk
         totalSpan = dTotMax - dTotMin
+        If totalSpan = 0 Then totalSpan = 1
         yMin = 2 * a + xWidth - CInt((dMin(i) - totalMin) / totalSpan * xWidth + a)   'Formula in MS Word file.
         yFirstQ = 2 * a + xWidth - CInt((dQuartile(i, 1) - totalMin) / totalSpan * xWidth + a)
         ySecondQ = 2 * a + xWidth - CInt((dQuartile(i, 2) - totalMin) / totalSpan * xWidth + a)
@@ -401,6 +421,8 @@ Public Class dlgBoxAndWhiskers
         dFormat.FormatFlags = StringFormatFlags.DirectionVertical
         g.DrawString(sGroupName(i), dFont, dColor, xPosition, a + iBoxWhiskerSize + 25, dFormat)
         dFormat.FormatFlags = StringFormatFlags.DisplayFormatControl
+        kBlack.Dispose()
+        kBlue.Dispose()
     End Sub
 
 #End Region
