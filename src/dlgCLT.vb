@@ -111,7 +111,7 @@ Public Class dlgCLT
         Dim lTemp As Long
 
         If IsNumeric(txtSampleSize.Text) Then
-            lTemp = txtSampleSize.Text
+            lTemp = Int(CDbl(txtSampleSize.Text))
             ' The limits 1 to 500 and the default 30 must match txtSampleSize_TextChanged and the
             ' label texts set in Load.
             If lTemp < 1 Then lSampleSize = 1 _
@@ -127,7 +127,7 @@ Public Class dlgCLT
         Dim lTemp As Long
 
         If IsNumeric(txtHowManyTimes.Text) Then
-            lTemp = txtHowManyTimes.Text
+            lTemp = Int(CDbl(txtHowManyTimes.Text))
             ' The limits 1 to 1000 and the default 100 must match txtHowManyTimes_TextChanged.
             If lTemp < 1 Then lHowManyTimes = 1 _
             Else If lTemp > 1000 Then lHowManyTimes = 1000 _
@@ -404,7 +404,7 @@ Public Class dlgCLT
 
     End Sub
 
-    Private Sub cboNumberOfDice_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNumberOfDice.Click
+    Private Sub cboNumberOfDice_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNumberOfDice.SelectedIndexChanged
         lblProc1.Text = "1. When you roll " + Me.cboNumberOfDice.Text + " dice,"
 
     End Sub
