@@ -153,10 +153,9 @@ Public Class dlgCat2SamplePtest
 
         Catch ex As Exception
             N1 = iElement(1)
-            iFreq1 = iSameData(1, 1)
-            dProp1 = iFreq1 / N1
             N2 = iElement(2)
-            iFreq2 = iSameData(2, 1)
+            findFrequency()
+            dProp1 = iFreq1 / N1
             dProp2 = iFreq2 / N2
         End Try
 
