@@ -70,7 +70,7 @@ Public Class dlgChi2Curve
             checkDF = False
             s += "    Degree of freedom(DF) must be a postive number." & vbCrLf
         End If
-        If IsNumeric(x) And strToDouble(x) > 0 Then
+        If IsNumeric(x) And Int(strToDouble(x) + 0.5) >= 1 Then
             ' Rounds DF to the nearest whole number, e.g. 2.4 becomes 2 and 2.5 becomes 3. Values
             ' above 500 are cut to 500 to match the (1-500) label.
             lDF = Int(strToDouble(x) + 0.5)
