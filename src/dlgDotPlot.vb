@@ -52,6 +52,8 @@ Public Class dlgDotPlot
     Private Sub graphReady()
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width 'Picture width determined by the Screen width
         frmGraph.PictureBox1.Height = 2000 'Picturebox default height
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)  'assign size for a new Bitmap based on Picturebox
         g = Graphics.FromImage(b)   'g = the Graphic occupy in Bitmap sheet
         frmGraph.PictureBox1.Image = b 'Picturebox image is the same as Bitmap b
@@ -121,19 +123,21 @@ Public Class dlgDotPlot
         'Draw x Axi to with desired distance from top of the vertical location
         '
         dDis = totalMax - totalMin 'keep minimum and maximum values from GraphDotPlotAll
+        If dDis = 0 Then dDis = 1 'all values equal: keep the range nonzero
         Dim pBlack As New Pen(Color.Black, 1), pBlue As New Pen(Color.Blue, 2) 'drawing tools
         ' Rows sit 30 pixels apart (y = 45, 75, 105, …), which matches the 5 + iH + 5 per group
         ' that graphDotPlotAll uses to place the shared axis.
         iBottomVDotPlot = 20 + i * (iTopVDotPlot + 10) - 5  'defined y coordinate of the row of this dot plot
         For iSub = 1 To iElement(i) 'starting from most left point to the most right point of the dot plot
             ' Maps a value onto the shared scale: x = (value − min) / range × plot size + 80. With
-            ' min 0, max 10, size 240, a value of 5 lands at 200. dDis must be nonzero: if every
-            ' value is equal, the quotient is not finite and the Integer assignment throws.
+            ' min 0, max 10, size 240, a value of 5 lands at 200. dDis is kept nonzero above, since
+            ' a zero range would make the quotient not finite and the Integer assignment throw.
             iDisX = (dData(i, iSub) - totalMin) / dDis * iPlotSize + iStartDotPlot
             'the current round variable divided by total value = proportion of distance of data points on the dot plot, to get how many pixels
             'that should the dot has to move rightward from the starting point
             g.DrawEllipse(pBlack, iDisX - 3, iBottomVDotPlot + 3, 6, 6) ' draw ellipse with ViewX = iDisX-3: to make the dot in the middle
         Next iSub
+        pBlack.Dispose() : pBlue.Dispose() 'release drawing tools
         'Draw the GROUP NAME on the right margin of the row(i) aware to keep the dot plot unchanged from right
         g.DrawString(sGroupName(i), dFont, dColor, iStartDotPlot + iDotPlotSize + 25, iBottomVDotPlot, dFormat)
     End Sub
