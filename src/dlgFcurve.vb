@@ -95,7 +95,7 @@ Public Class dlgFcurve
             temp += vbCrLf
         End If
 
-        If IsNumeric(strDF) = True And (strToDouble(strDF)) > 0 Then
+        If IsNumeric(strDF) = True And Int(strToDouble(strDF) + 0.5) > 0 Then
             ' Boxes 1 and 3 feed lDF1, boxes 2 and 4 feed lDF2, so one pair of fields serves both
             ' modes.
             If i = 1 Or i = 3 Then
