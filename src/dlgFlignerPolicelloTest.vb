@@ -82,7 +82,7 @@ Public Class dlgFlignerPolicelloTest
         If isSmallCombination(iN1, iN2, 40000) = True Then Call doPermutation()
         ' Table values exist only when both samples are 12 or fewer. readExactP must fill the
         ' arrays before showPRange reads them.
-        If iN1 < 13 And iN2 < 13 Then
+        If iN1 < 13 And iN2 < 13 And iSmaller > 2 Then
             Call readExactP()
             Call showPRange()
         End If
