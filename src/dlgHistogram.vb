@@ -140,7 +140,7 @@ Public Class dlgHistogram
     End Sub
 
     Private Sub readInterval()
-        If IsNumeric(cboInterval.Text) = True Then
+        If IsNumeric(cboInterval.Text) = True AndAlso Val(numCP(cboInterval.Text)) <> 0 Then
             dStep = Val(numCP(cboInterval.Text))
         Else
             dStep = 10
@@ -335,6 +335,8 @@ Public Class dlgHistogram
     End Sub
 
     Private Sub graphReady()
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
