@@ -446,11 +446,11 @@ Public Class dlgJonckheere
 
         ' varX
         dVarS = (2 * (sN3 - sSumTi3 - sSumMi3) + 3 * (sN2 - sSumTi2 - sSumMi2) + 5 * sN) / 18
-        ' Every factor here is Integer, so the products are checked in Integer range and throw
-        ' OverflowException once they pass it. 9*n*(n-1)*(n-2) alone allows n only up to 621. With
+        ' Each tie term is an Integer sum. Their product and the divisor 9*n*(n-1)*(n-2) are
+        ' formed in Double. With
         ' n below 3 the divisor is zero, and / gives Infinity or NaN instead of an error.
-        dVarS = dVarS + ((sSumTi3 - 3 * sSumTi2 + 2 * sN) * (sSumMi3 - 3 * sSumMi2 + 2 * sN)) / (9 * sN * (sN - 1) * (sN - 2))
-        dVarS = dVarS + ((sSumTi2 - sN) * (sSumMi2 - sN)) / (2 * sN * (sN - 1))
+        dVarS = dVarS + (CDbl(sSumTi3 - 3 * sSumTi2 + 2 * sN) * (sSumMi3 - 3 * sSumMi2 + 2 * sN)) / (9.0 * sN * (sN - 1) * (sN - 2))
+        dVarS = dVarS + (CDbl(sSumTi2 - sN) * (sSumMi2 - sN)) / (2 * sN * (sN - 1))
 
         sTemp = sTemp & "    Var(S) = " & vbCrLf
 
