@@ -457,9 +457,9 @@ L0:
             'calculate probability into Count1 or Count2.
             If sUvalueOld(1) < sUvalueOld(2) Then
                 ' This one-tailed count checks the same side as the smaller observed U.
-                If sUvalue(1) <= sSmallU Then iCount1 = iCount1 + 1
-            Else
                 If sUvalue(2) <= sSmallU Then iCount1 = iCount1 + 1
+            Else
+                If sUvalue(1) <= sSmallU Then iCount1 = iCount1 + 1
             End If
             ' The two-tailed count uses the smaller U of each resample.
             If sU <= sSmallU Then iCount2 = iCount2 + 1
