@@ -117,9 +117,13 @@ Public Class dlgMcNemar
 
         ' Example: 10 and 4 give (6 - 0.5)^2 / 14 = 2.161. When the cells are equal, the squaring
         ' turns the negative -0.5 into a positive 0.25, so the statistic is never below zero. Two
-        ' zero cells give +Infinity.
-        dChiHalf = (Abs(dC2R1 - dC1R2) - 0.5) ^ 2 / (dC2R1 + dC1R2)
-        dProbHalf = findRightFromChi(dChiHalf, 1)
+        ' zero cells leave the statistic at zero with a p-value of 1.
+        If dC2R1 + dC1R2 > 0 Then
+            dChiHalf = (Abs(dC2R1 - dC1R2) - 0.5) ^ 2 / (dC2R1 + dC1R2)
+            dProbHalf = findRightFromChi(dChiHalf, 1)
+        Else
+            dProbHalf = 1
+        End If
     End Sub
 
     Private Sub findChiAndPOne()
@@ -131,9 +135,13 @@ Public Class dlgMcNemar
         dC1R2 = dData(2, 1)
 
         ' Example: 10 and 4 give (6 - 1)^2 / 14 = 1.786. Equal cells give 1 / sum rather than
-        ' zero, and two zero cells give +Infinity.
-        dChiOne = (Abs(dC2R1 - dC1R2) - 1) ^ 2 / (dC2R1 + dC1R2)
-        dProbOne = findRightFromChi(dChiOne, 1)
+        ' zero, and two zero cells leave the statistic at zero with a p-value of 1.
+        If dC2R1 + dC1R2 > 0 Then
+            dChiOne = (Abs(dC2R1 - dC1R2) - 1) ^ 2 / (dC2R1 + dC1R2)
+            dProbOne = findRightFromChi(dChiOne, 1)
+        Else
+            dProbOne = 1
+        End If
     End Sub
 
 
