@@ -751,6 +751,9 @@ L0:
         dP(10, 2) = 0.9835
         dP(10, 3) = 0.9757
 
+        ' Sizes outside the table use its end rows.
+        kN = Min(Max(kN, diN(1)), diN(10))
+        j = 9
         ' j ends up as the row just below kN: the first row whose size exceeds kN, minus one.
         For kp = 1 To 10 Step 1
             If kN < diN(kp) Then
@@ -812,6 +815,8 @@ L0:
         ' The picture box takes the full primary-screen width and a fixed height of 2000. The
         ' bitmap matches that size and is attached before being cleared to white.
         My.Forms.frmGraph.PictureBox1.Height = 2000
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(My.Forms.frmGraph.PictureBox1.Width, My.Forms.frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         My.Forms.frmGraph.PictureBox1.Image = b
