@@ -149,6 +149,7 @@ Public Class dlgOneT
     Private Sub readGivenSD()
         On Error GoTo L0
 
+        If IsNumeric(txtSD.Text) = False Then GoTo L0
         dGivenSD = Val(numCP(txtSD.Text))
         Exit Sub
 L0:     dGivenSD = dSampleSD(1)
