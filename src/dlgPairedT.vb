@@ -52,7 +52,7 @@ Public Class dlgPairedT
             .Items.Add("is greater than")
             .Items.Add("is less than")
             ' This default and the item texts must match the exact strings tested in readWhichOpt.
-            ' Otherwise the choice falls through to option 4.
+            ' Otherwise the choice falls back to the two-sided option 1.
             .Text = "is not equal to"
         End With
 
@@ -107,7 +107,9 @@ Public Class dlgPairedT
             cWhichOpt = " is less than "
             cProb = "P(<t)"
         Else
-            iWhichOpt = 4
+            iWhichOpt = 1
+            cWhichOpt = " is not equal to "
+            cProb = "P(>|T|)"
         End If
     End Sub
 
