@@ -735,6 +735,8 @@ Public Class dlgPearsonCorr
         frmGraph.PictureBox1.Height = 1000                               ' Find window height
         ' b and g are shared with graphRvalues and graphRandPvalues, so this must run before both.
         ' The width follows the primary screen, and the height is fixed at 1000.
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height) ' allocate virtual memory for drawing
         g = Graphics.FromImage(b)                               ' get drawing area
         frmGraph.PictureBox1.Image = b                          ' tell PictureBox to display bitmap b
