@@ -115,11 +115,15 @@ Public Class dlgPoisson
 
 
     ''' <summary>
-    ''' Table covers X = 0..iNum, with iNum = floor(12 * sqrt(m)) and at least 10. For m = 4, iNum =
+    ''' Table covers X = 0..iNum, with iNum = floor(12 * sqrt(m)), raised to floor(m + 6 * sqrt(m))
+    ''' when that is larger, and at least 10. For m = 4, iNum =
     ''' 24; for m = 0.25, 12 * 0.5 = 6, so iNum = 10. ReDim with iNum gives iNum + 1 slots.
     ''' </summary>
     Private Sub redimArray()
         iNum = CInt(Int((dMean ^ 0.5) * 12))
+        If (iNum < dMean + (dMean ^ 0.5) * 6) Then
+            iNum = CInt(Int(dMean + (dMean ^ 0.5) * 6))
+        End If
         If (iNum < 10) Then
             iNum = 10
         End If
@@ -170,7 +174,9 @@ Public Class dlgPoisson
         ' Scales the bars so the largest probability gets about 50 units. With Step 2 that is
         ' about 25 stars. For dMax = 0.2707: 50 / 0.2707 gives 184, and 184 * 0.2707 gives 49,
         ' which prints 25 stars.
-        iTemp1 = CInt(Int(50 / dMax))
+        If (dMax > 0) Then
+            iTemp1 = CInt(Int(50 / dMax))
+        End If
 
         sDocu += "POISSON PROBABILITY WHEN m = " + CStr(dMean) + vbCrLf + vbCrLf
         For i = 0 To iNum
