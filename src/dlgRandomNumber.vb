@@ -74,8 +74,8 @@ Public Class dlgRandomNumber
             Else
                 sHelp = txtFrom.Text
             End If
-            ' Negative bounds become positive, so "-5" is read as 5.
-            dblFrom = Math.Abs(strToDouble(sHelp))
+            ' Negative bounds are kept, so "-5" is read as -5.
+            dblFrom = strToDouble(sHelp)
             ' CLng rounds half to even, so 2.5 gives 2 and 3.5 gives 4.
             lngFrom = CLng(dblFrom)
         Else
@@ -89,7 +89,7 @@ Public Class dlgRandomNumber
             Else
                 sHelp = txtTo.Text
             End If
-            dblTo = Math.Abs(strToDouble(sHelp))
+            dblTo = strToDouble(sHelp)
             lngTo = CLng(dblTo)
         Else
             dblTo = 9
