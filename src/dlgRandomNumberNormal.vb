@@ -1,5 +1,5 @@
 Public Class dlgRandomNumberNormal
-    Dim lngHowMany As Long, dblMean As Single, dblSD As Single
+    Dim lngHowMany As Long, dblMean As Double, dblSD As Double
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         DialogResult = DialogResult.OK
         Dim snum As Double, sTemp As String
