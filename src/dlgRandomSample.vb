@@ -130,6 +130,9 @@ Public Class dlgRandomSample
                     sDocu = sDocu + wDD(dData(i, lRndNumber(i, j))) + "}" + vbCrLf + vbCrLf
                 End If
             Next j
+            If lHowMany(i) = 0 Then
+                sDocu = sDocu + "}" + vbCrLf + vbCrLf
+            End If
 
         Next i
 
