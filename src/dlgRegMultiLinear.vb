@@ -290,7 +290,7 @@ Public Class dlgRegMultiLinear
         For u = 2 To iBetaSu
             sLine = sLine & writeStringRight(iLen(u - 1) + 4, sVariables(u))
         Next
-        sLine = sLine & writeStringRight(iBetaSu + 4, "Y")
+        sLine = sLine & writeStringRight(iLen(iBetaSu) + 4, "Y")
         sLine = sLine & "        95% CI FOR Yp" & vbNewLine
         sLine = sLine & vbNewLine
         For w = 1 To iLess
@@ -424,6 +424,8 @@ Public Class dlgRegMultiLinear
     Private Sub graphReady()
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = 1000
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
@@ -477,37 +479,6 @@ Public Class dlgRegMultiLinear
             Call g.DrawLine(kBlack, xThirdGroup, yThirdGroup + u * distZ, xThirdGroup + 6, yThirdGroup + u * distZ - 2)
         Next
 
-        For u = 1 To iLess
-            ' Each variable is scaled to 0..1 by its own dMin and dMax, so all three need dMax
-            ' greater than dMin. An equal pair gives NaN, and converting that to a pixel Integer
-            ' throws.
-            xStringThird = xOriginalPoint + (((dData(1, u) - dMin(1)) / (dMax(1) - dMin(1))) * distX * 10)
-            yStringThird = yOriginalPoint - (((dData(1, u) - dMin(1)) / (dMax(1) - dMin(1))) * distY * 10)
-
-            extremePdataPointX = xOriginalPoint - (((dData(2, u) - dMin(2)) / (dMax(2) - dMin(2))) * distXtheOther * 10)
-            extremePdataPointY = yOriginalPoint - (((dData(2, u) - dMin(2)) / (dMax(2) - dMin(2))) * distYtheOther * 10)
-
-            xThirdPoint = xThirdGroup
-            yThirdPoint = yTheOther - (((dData(3, u) - dMin(3)) / (dMax(3) - dMin(3))) * distZ * 10)
-
-            ' The point starts at the base corner, moves along both horizontal axes by its
-            ' predictor values, then rises by its scaled response.
-            newX = xStringThird - (xOriginalPoint - extremePdataPointX)
-            newY = yStringThird - (yOriginalPoint - extremePdataPointY) - (yTheOther - yThirdPoint)
-            If bGraphicData = True Then
-                ' The comparison is with the full model's fitted value for the same observation.
-                ' The drop line runs down to the point's position on the floor.
-                If dData(3, u) > dYp(u, 1) Then     'data greater than regressed plane
-                    g.DrawEllipse(kRed, newX - 3, newY - 3, 6, 6)
-                    g.DrawLine(kOrange, newX, newY, newX, yStringThird - (yOriginalPoint - extremePdataPointY))
-                Else
-                    g.FillEllipse(Brushes.Blue, newX - 3, newY - 3, 6, 6)
-                    g.DrawLine(kLightBlue, newX, newY, newX, yStringThird - (yOriginalPoint - extremePdataPointY))
-                End If
-            End If
-        Next
-
-
         'drawing regression plane
         Dim Bv(10, 10), Bmax, Bmin As Double
         For u = 0 To 10
@@ -531,6 +502,37 @@ Public Class dlgRegMultiLinear
 
         If dMax(3) > Bmax Then Bmax = dMax(3)
         If dMin(3) < Bmin Then Bmin = dMin(3)
+
+        For u = 1 To iLess
+            ' Each predictor is scaled to 0..1 by its own dMin and dMax, and the response by the
+            ' plane's Bmin and Bmax, so each pair needs its maximum greater than its minimum.
+            ' An equal pair gives NaN, and converting that to a pixel Integer throws.
+            xStringThird = xOriginalPoint + (((dData(1, u) - dMin(1)) / (dMax(1) - dMin(1))) * distX * 10)
+            yStringThird = yOriginalPoint - (((dData(1, u) - dMin(1)) / (dMax(1) - dMin(1))) * distY * 10)
+
+            extremePdataPointX = xOriginalPoint - (((dData(2, u) - dMin(2)) / (dMax(2) - dMin(2))) * distXtheOther * 10)
+            extremePdataPointY = yOriginalPoint - (((dData(2, u) - dMin(2)) / (dMax(2) - dMin(2))) * distYtheOther * 10)
+
+            xThirdPoint = xThirdGroup
+            yThirdPoint = yTheOther - (((dData(3, u) - Bmin) / (Bmax - Bmin)) * distZ * 10)
+
+            ' The point starts at the base corner, moves along both horizontal axes by its
+            ' predictor values, then rises by its scaled response.
+            newX = xStringThird - (xOriginalPoint - extremePdataPointX)
+            newY = yStringThird - (yOriginalPoint - extremePdataPointY) - (yTheOther - yThirdPoint)
+            If bGraphicData = True Then
+                ' The comparison is with the full model's fitted value for the same observation.
+                ' The drop line runs down to the point's position on the floor.
+                If dData(3, u) > dYp(u, 1) Then     'data greater than regressed plane
+                    g.DrawEllipse(kRed, newX - 3, newY - 3, 6, 6)
+                    g.DrawLine(kOrange, newX, newY, newX, yStringThird - (yOriginalPoint - extremePdataPointY))
+                Else
+                    g.FillEllipse(Brushes.Blue, newX - 3, newY - 3, 6, 6)
+                    g.DrawLine(kLightBlue, newX, newY, newX, yStringThird - (yOriginalPoint - extremePdataPointY))
+                End If
+            End If
+        Next
+
 
         Dim x1 As Integer
         Dim x2 As Integer
