@@ -150,6 +150,8 @@ Public Class dlgRegMultiLinearInteract
         frmGraph.PictureBox1.Height = 1000
 
         'create the drawing surface and clear it
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         ' A new bitmap replaces any earlier image each time.
@@ -550,35 +552,6 @@ Public Class dlgRegMultiLinearInteract
             g.DrawLine(kBlack, horizontalstar, verticalstar + stick * scaz, horizontalstar + 6, verticalstar + stick * scaz - 2)
         Next stick
 
-        'plot the data points
-        For stick = 1 To iLess
-            ' Each value is scaled to 0..1 by (v - min) / (max - min), so every column needs max >
-            ' min. With max = min the quotient is NaN or infinite and the conversion to Integer
-            ' throws.
-            XValue = ximin + ((dData(1, stick) - dMin(1)) / (dMax(1) - dMin(1))) * xc * 10
-            YValue = yimin - ((dData(1, stick) - dMin(1)) / (dMax(1) - dMin(1))) * yc * 10
-            YCenter1 = ximin - ((dData(2, stick) - dMin(2)) / (dMax(2) - dMin(2))) * scax * 10
-            XCenter1 = yimin - ((dData(2, stick) - dMin(2)) / (dMax(2) - dMin(2))) * scay * 10
-            ZValue = yid - ((dData(3, stick) - dMin(3)) / (dMax(3) - dMin(3))) * scaz * 10
-            ' Oblique projection: X1 moves the point along the front axis, X2 along the side axis
-            ' and Z lifts it straight up. YCenter1 carries the horizontal shift from X2 and
-            ' XCenter1 the vertical one. With X1 at its maximum and X2 and Z at their minimums the
-            ' point lands at (580, 430).
-            XPoint = XValue - (ximin - YCenter1)
-            YPoint = YValue - (yimin - XCenter1) - (yid - ZValue)
-            If (bGraphicData = True) Then
-                ' A point equal to its fitted value takes the blue "below" style. The stick runs
-                ' from the point down to its spot on the base plane.
-                If dData(3, stick) > dYp(stick, 1) Then
-                    g.DrawLine(kOrange, XPoint, YPoint, XPoint, YValue - (yimin - XCenter1))
-                    g.DrawEllipse(kRed, XPoint - 3, YPoint - 3, 6, 6)
-                Else
-                    g.DrawLine(kLightBlue, XPoint, YPoint, XPoint, YValue - (yimin - XCenter1))
-                    g.FillEllipse(Brushes.Blue, XPoint - 3, YPoint - 3, 6, 6)
-                End If
-            End If
-        Next
-
         'make the test value of Z
         ReDim Yval(10, 10)
         ' The fitted surface is sampled on an 11 by 11 grid, stepping each predictor from its min
@@ -606,6 +579,35 @@ Public Class dlgRegMultiLinearInteract
         ' labels covering both the surface and the data.
         If dMax(3) > g0 Then g0 = dMax(3)
         If dMin(3) < zc Then zc = dMin(3)
+
+        'plot the data points
+        For stick = 1 To iLess
+            ' Each value is scaled to 0..1 by (v - min) / (max - min), so every column needs max >
+            ' min. With max = min the quotient is NaN or infinite and the conversion to Integer
+            ' throws.
+            XValue = ximin + ((dData(1, stick) - dMin(1)) / (dMax(1) - dMin(1))) * xc * 10
+            YValue = yimin - ((dData(1, stick) - dMin(1)) / (dMax(1) - dMin(1))) * yc * 10
+            YCenter1 = ximin - ((dData(2, stick) - dMin(2)) / (dMax(2) - dMin(2))) * scax * 10
+            XCenter1 = yimin - ((dData(2, stick) - dMin(2)) / (dMax(2) - dMin(2))) * scay * 10
+            ZValue = yid - ((dData(3, stick) - zc) / (g0 - zc)) * scaz * 10
+            ' Oblique projection: X1 moves the point along the front axis, X2 along the side axis
+            ' and Z lifts it straight up. YCenter1 carries the horizontal shift from X2 and
+            ' XCenter1 the vertical one. With X1 at its maximum and X2 and Z at their minimums the
+            ' point lands at (580, 430).
+            XPoint = XValue - (ximin - YCenter1)
+            YPoint = YValue - (yimin - XCenter1) - (yid - ZValue)
+            If (bGraphicData = True) Then
+                ' A point equal to its fitted value takes the blue "below" style. The stick runs
+                ' from the point down to its spot on the base plane.
+                If dData(3, stick) > dYp(stick, 1) Then
+                    g.DrawLine(kOrange, XPoint, YPoint, XPoint, YValue - (yimin - XCenter1))
+                    g.DrawEllipse(kRed, XPoint - 3, YPoint - 3, 6, 6)
+                Else
+                    g.DrawLine(kLightBlue, XPoint, YPoint, XPoint, YValue - (yimin - XCenter1))
+                    g.FillEllipse(Brushes.Blue, XPoint - 3, YPoint - 3, 6, 6)
+                End If
+            End If
+        Next
 
         'calc on 3D
         ReDim grid(10, 10, 2)
