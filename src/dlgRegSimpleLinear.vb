@@ -375,7 +375,11 @@ Public Class dlgRegSimpleLinear
         For i = 1 To Element
             yp1 = Int((dData(1, i) - dMinX) / dH)
 
-            yp = Int((dData(2, i) - dMinY) / dW)
+            If dW = 0 Then
+                yp = 0
+            Else
+                yp = Int((dData(2, i) - dMinY) / dW)
+            End If
 
             ' Indices are truncated with Int. Any point past the last row or column is moved to
             ' the top-right cell rather than indexing outside the array.
@@ -406,7 +410,11 @@ Public Class dlgRegSimpleLinear
             dYp = dBeta(1, 1) + (dMinX + Col * dH) * dBeta(2, 1)
             ' The line's row is rounded by the implicit Integer conversion, unlike the truncated
             ' point cells. "-" is drawn only in empty cells, so counts stay visible.
-            n2 = (dYp - dMinY) / dW
+            If dW = 0 Then
+                n2 = 0
+            Else
+                n2 = (dYp - dMinY) / dW
+            End If
 
             If n2 >= 0 And n2 <= cRow Then
                 If s(n2, Col) = " " Then s(n2, Col) = "-"
