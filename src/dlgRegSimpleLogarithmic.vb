@@ -294,7 +294,7 @@ PerfectRegression:
 
         For i = 1 To iMax
             iC = Int((dData(1, i) - dMinX) / dc)
-            iR = Int((dData(2, i) - dMinY) / dr)
+            iR = If(dr > 0, Int((dData(2, i) - dMinY) / dr), 0)
             ' A value exactly at the maximum lands on index 60 or 24, which is still inside the
             ' array; anything beyond is put in the top-right corner cell.
             If iC > iColMax Or iR > iRowMax Then
