@@ -232,7 +232,7 @@ Public Class dlgRegSimpleQuadratic
 
         For wj = 1 To il 'data의 index
             wx = Int((dData(1, wj) - dMinX) / ws) 'x축의 index
-            wy = Int((dData(2, wj) - dMinY) / yr) 'y축 index
+            wy = If(yr > 0, Int((dData(2, wj) - dMinY) / yr), 0) 'y축 index
             ' Keeps the increment inside the array if either index exceeds its upper bound.
             If wx > wColumn Or wy > wLine Then
                 wx = wColumn
@@ -257,7 +257,7 @@ Public Class dlgRegSimpleQuadratic
             yc = dBeta(1, 1) + (dMinX + wj * ws) * dBeta(2, 1) + (dMinX + wj * ws) ^ 2 * dBeta(3, 1)
             ' Assigning to an Integer rounds to nearest, while the data points above use Int,
             ' which truncates.
-            wy = (yc - dMinY) / yr
+            wy = If(yr > 0, (yc - dMinY) / yr, 0)
             If wy >= 0 And wy <= wLine Then
                 ' The curve only fills blank cells, so point counts are never overwritten.
                 If c(wy, wj) = " " Then c(wy, wj) = "-" 'regression line
