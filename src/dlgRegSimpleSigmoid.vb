@@ -33,8 +33,8 @@ Public Class dlgRegSimpleSigmoid
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Try
-            ' A negative Y cannot be transformed, and an error here is treated the same way.
-            If dMin(2) < 0 Then GoTo L1
+            ' A Y at or below zero cannot be transformed, and an error here is treated the same way.
+            If dMin(2) <= 0 Then GoTo L1
         Catch ex As Exception
             GoTo L1
         End Try
@@ -101,7 +101,7 @@ L0:
         frmDocu.richText.Focus()
         Exit Sub
 L1:
-        sDocu = sDocu & "MINIMUM VALUE (" & dMin(2) & ") MUST BE GREATER THAN OR EQUAL TO ZERO." & vbCrLf
+        sDocu = sDocu & "MINIMUM VALUE (" & dMin(2) & ") MUST BE GREATER THAN ZERO." & vbCrLf
         writeTheResults()
         Me.Close()
         frmDocu.richText.Focus()
@@ -152,11 +152,11 @@ L100:
         Dim dMax1, dMax2, dMaxNow1, dMaxNow2, dSumSq1, dSumSq2 As Double
         Dim iCount, iCount2 As Integer
         ' The search runs 25 halvings of the range from the largest Y to twice it. For example,
-        ' with dMaxY = 10 it starts at 15 in [10, 20] and ends within 10 / 2^25 of the best value
+        ' with a largest Y of 10 it starts at 15 in [10, 20] and ends within 10 / 2^25 of the best value
         ' found.
         iCount2 = 24
-        ' This relies on dMaxY, so readValues must set the axis limits before any call here.
-        dMax1 = dMaxY
+        ' This starts from the largest data value, not the axis limit.
+        dMax1 = dMax(2)
         dMax2 = dMax1 * 2
         dMaxNow1 = (dMax1 + dMax2) / 2
         dMaxNow2 = dMaxNow1 + 0.001
