@@ -327,7 +327,7 @@ Public Class dlgRegSimpleSquareRoot
             ' The grid is 61 columns by 25 rows. With X in [0, 60], a point at X = 17.5 falls in
             ' column 17, and X = dMaxX lands in the last column, 60.
             iC = Int((dData(1, k) - dMinX) / dSpaceOfX)
-            iR = Int((dData(2, k) - dMinY) / dSpaceOfY)
+            iR = If(dSpaceOfY > 0, Int((dData(2, k) - dMinY) / dSpaceOfY), 0)
 
             ' A point beyond either edge is placed in the top-right cell, not clipped.
             If iC > iColumns Or iR > iRows Then
@@ -365,7 +365,7 @@ Public Class dlgRegSimpleSquareRoot
                 Y = dLower - Math.Abs(Yp) ^ 0.5
             End If
             ' CInt rounds to the nearest row, while the data points use Int, which floors.
-            iR = CInt((Y - dMinY) / dSpaceOfY)
+            iR = If(dSpaceOfY > 0, CInt((Y - dMinY) / dSpaceOfY), 0)
             If iR >= 0 And iR <= iRows Then
                 ' The curve marks only empty cells, so data counts are never overwritten.
                 If Diagram(iR, iC) = " " Then Diagram(iR, iC) = "-"
