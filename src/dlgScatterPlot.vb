@@ -273,6 +273,8 @@ Public Class dlgScatterPlot
     Private Sub graphReady()
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = 1000
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
@@ -346,6 +348,8 @@ Public Class dlgScatterPlot
         ' give 400 px with the grid ending at 340.
         frmGraph.PictureBox1.Width = (iGroupSu + 1) * 100
         frmGraph.PictureBox1.Height = (iGroupSu + 1) * 100
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
