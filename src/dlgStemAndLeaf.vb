@@ -179,8 +179,8 @@ Public Class dlgStemAndLeaf
         Dim dMin2 As Double
         Dim dMax2 As Double
         Try
-            dMin2 = dModiMin
-            dMax2 = dModiMax
+            dMin2 = Math.Round(dModiMin, 9)
+            dMax2 = Math.Round(dModiMax, 9)
 
             ' Int floors, so the first stem for a minimum of -3 is -10 and every remainder in
             ' makeStringArray stays in 0 to 9.
@@ -208,10 +208,10 @@ Public Class dlgStemAndLeaf
         Next i
 
         For i = 1 To iElement(iGr)
-            iLoc = Int((dModiData(i) - iFirstStep) / dModiInterval) + 1
+            iLoc = Int((Math.Round(dModiData(i), 9) - iFirstStep) / dModiInterval) + 1
             ' The remainder lies in 0 to 10, so its first character is the leaf digit. For
             ' example, 37.4 with a first step of 30 gives "7".
-            sTemp = Mid(dModiData(i) - (iFirstStep + (iLoc - 1) * dModiInterval), 1, 1)
+            sTemp = Mid(Math.Round(dModiData(i), 9) - (iFirstStep + (iLoc - 1) * dModiInterval), 1, 1)
             If isFive Then
                 If CDbl(sTemp) < 5 Then
                     cLeaf(iLoc) += sTemp
