@@ -113,6 +113,7 @@ exitHandler:
             ' as Label1 shows.
             iDF = Int(strToDouble(st) + 0.5)
             If iDF > 5000 Then iDF = 5000
+            If iDF < 1 Then iDF = 1
         Else
             checkDF = False
             sError = sError & "    Degree of freedom must a positive number." & vbCrLf
@@ -166,7 +167,7 @@ exitHandler:
                 limL & "." & vbCrLf
         End If
         ' The upper limit 0.5 is inclusive; limL only feeds the message text.
-        If strToDouble(st) <= 0.5 Then
+        If strToDouble(st) > 0 And strToDouble(st) <= 0.5 Then
             dRightArea = strToDouble(st)
         Else
             checkRightArea = False
