@@ -220,6 +220,7 @@ L0:
 
     Private Sub readGivenSD1()
         On Error GoTo L0
+        If IsNumeric(txtSD1.Text) = False Then GoTo L0
         dGivenSD1 = Val(numCP(txtSD1.Text))
         Exit Sub
 
@@ -229,6 +230,7 @@ L0:
 
     Private Sub readGivenSD2()
         On Error GoTo L0
+        If IsNumeric(txtSD2.Text) = False Then GoTo L0
         dGivenSD2 = Val(numCP(txtSD2.Text))
         Exit Sub
 
@@ -460,7 +462,7 @@ L0:
         j += "" & vbCrLf
         j += "    Test Statistic Z" & vbCrLf
         '
-        j += "      = " & writeDD(dGivenMean1 - dGivenMean2) & " / (" & writeDD(dGivenSD1) & " * (1 / " & iGivenN1 & " + 1 / " & iGivenN2 & ") ^ 0.5)" & vbCrLf
+        j += "      = " & writeDD(dGivenMean1 - dGivenMean2) & " / (" & writeDD(dGivenVar1) & "/" & iGivenN1 & " + " & writeDD(dGivenVar2) & "/" & iGivenN2 & ")^0.5" & vbCrLf
 
         j += "      = " & writeDD(abZstat) & vbCrLf & vbCrLf
 
