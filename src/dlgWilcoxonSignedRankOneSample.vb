@@ -479,6 +479,7 @@ Public Class dlgWilcoxonSignedRankOneSample
 			Next 
 			' The two-sided value is twice the lower tail up to the smaller rank sum.
 			dProbW = dProbW * 2
+			If dProbW > 1 Then dProbW = 1
 			
 		End If
 		
@@ -562,7 +563,7 @@ Public Class dlgWilcoxonSignedRankOneSample
 		' For n = 10: E = 27.5, Var = 96.25, SD ≈ 9.81. The / operator divides in floating point,
 		' so the .5 is kept.
 		dExpect = iNforTest * (iNforTest + 1) / 4
-		dVar = iNforTest * (iNforTest + 1) * (2 * iNforTest + 1) / 24
+		dVar = CDbl(iNforTest) * (iNforTest + 1) * (2 * iNforTest + 1) / 24
 		dSD = dVar ^ (0.5)
 		
 		sTemp = sTemp & "  Normal Approximation" & vbNewLine
