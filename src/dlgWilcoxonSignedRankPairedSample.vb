@@ -297,8 +297,8 @@ Public Class dlgWilcoxonSignedRankPairedSample
         ' These are the SDs of W and of W+. For iNr = 10: 10*11*21 = 2310, so sqrt(2310/6) = 19.62
         ' and sqrt(2310/24) = 9.81. If every difference is zero, both are 0 and the Z values come
         ' from a Double division by zero.
-        dSigma = (iNr * (iNr + 1) * (2 * iNr + 1) / 6) ^ 0.5
-        dSigma2 = (iNr * (iNr + 1) * (2 * iNr + 1) / 24) ^ 0.5
+        dSigma = (CDbl(iNr) * (iNr + 1) * (2 * iNr + 1) / 6) ^ 0.5
+        dSigma2 = (CDbl(iNr) * (iNr + 1) * (2 * iNr + 1) / 24) ^ 0.5
     End Sub
 
     Sub findZandP()
@@ -439,6 +439,7 @@ Public Class dlgWilcoxonSignedRankPairedSample
             ' The two-sided value doubles the lower tail, relying on the null distribution being
             ' symmetric.
             dP = dP * 2.0#
+            If dP > 1 Then dP = 1
             sTemp &= "    P(<=" & CStr(iMinP) & " or >=" & CStr(iMaxP) & ") = " & writeDD(dP) & vbCrLf
         End If
         sTemp &= vbCrLf
