@@ -11,8 +11,9 @@ Partial Public Class frmMain
     ''' makeLastSet writes them, so adding or moving a value means changing both methods together.
     ''' </summary>
     Private Sub readLastSet()
+        Dim objReader As StreamReader = Nothing
         Try
-            Dim objReader As New StreamReader(Application.StartupPath + "\mylastset.ini")
+            objReader = New StreamReader(Application.StartupPath + "\mylastset.ini")
             Dim s As String = ""
             isDecimalComma = objReader.ReadLine()
             bFreeDeci = objReader.ReadLine()
@@ -81,6 +82,9 @@ Partial Public Class frmMain
                 isWindowsCHV = 2
             End If
         Catch ex As Exception
+            If objReader IsNot Nothing Then
+                objReader.Close()
+            End If
             bFreeDeci = True
             iDeci = 2
             iDeciP = 4
@@ -179,8 +183,8 @@ Partial Public Class frmMain
             If dres = DialogResult.OK Then
                 If dig.CheckFileExists And dig.CheckPathExists Then
                     sFileName = dig.FileName
-                    ' Reads with the system ANSI code page. The save handlers below write with
-                    ' StreamWriter's default UTF-8 encoding instead.
+                    ' Reads with the system ANSI code page unless a byte-order mark is found. The
+                    ' data save handler below writes UTF-8 with a byte-order mark.
                     objReader = New StreamReader(sFileName, Encoding.Default)
                     frmCode.Text = "Data: " & showFileNameOnly(sFileName)
                     Do
@@ -216,7 +220,7 @@ Partial Public Class frmMain
                 ' The caption changes before the file is written, so it names the new file even if
                 ' the write then fails.
                 frmCode.Text = "Data: " & showFileNameOnly(sFileName)
-                objWriter = New StreamWriter(sFileName)
+                objWriter = New StreamWriter(sFileName, False, Encoding.UTF8)
                 s = frmCode.richText.Text
                 objWriter.Write(s)
                 objWriter.Close()
