@@ -481,6 +481,8 @@ L0:
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = 1000
         'make clean picture box array
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height) 'fresh start
         g = Graphics.FromImage(b) 'make graphic object and set it to the picture.
         frmGraph.PictureBox1.Image = b
@@ -534,7 +536,7 @@ L0:
         ' These guard against zero data range so the scatter positions do not divide by zero.
         If dXinc = 0 Then dXinc = 1 / m
         If dYinc = 0 Then dYinc = 1 / m
-        For i = 0 To iLess 'plotting all the data
+        For i = 1 To iLess 'plotting all the data
             'scatterplot
             iPx = CInt((dData(1, i) - dMin(1)) / dXinc)
             ' Pixel y is flipped so larger Y is higher. With 0/1 data, 1 sits at the top margin
@@ -547,7 +549,7 @@ L0:
             dFX = 1 / (1 + Math.E ^ (-1 * dBeta(1, 1) - dBeta(2, 1) * dXpoint))
             'plotting loP(p) 
             iPx = CInt((dXpoint - dMin(1)) / dX * m)
-            iPy = CInt(m - (dFX - dMin(2)) / dY * m)
+            iPy = CInt(m - (dFX - dMin(2)) / dYinc)
             g.FillEllipse(Brushes.Blue, n + iPx - 1, p + iPy - 1, 2, 2)
         Next i
 
@@ -612,7 +614,7 @@ L0:
 
         If dXinc = 0 Then dXinc = 1 / m
         If dYinc = 0 Then dYinc = 1 / m
-        For i = 0 To iLess 'plotting all the data
+        For i = 1 To iLess 'plotting all the data
             'scatterplot
             iPx = CInt((dData(1, i) - dMin(1)) / dXinc)
             iPy = CInt(m - (dData(2, i) - dMin(2)) / dYinc)
@@ -623,7 +625,7 @@ L0:
             dXpoint = dMin(1) + i * dXinc 'plot xs
             dFX = 1 / (1 + Math.E ^ (-1 * dBeta(1, 1) - dBeta(2, 1) * dXpoint))
             iPx = CInt((dXpoint - dMin(1)) / dX * m) 'x vals for centers
-            iPy = CInt(m - (dFX - dMin(2)) / dY * m)
+            iPy = CInt(m - (dFX - dMin(2)) / dYinc)
             g.FillEllipse(Brushes.Blue, n + iPx - 1, p + iPy - 1, 2, 2)
         Next i
 
