@@ -515,7 +515,11 @@ Module modDescriptive
                 ' All groups share one scale from the grand minimum and maximum of the groups
                 ' drawn, and the maximum maps to bin 48. With min 0 and max 96, a value of 50
                 ' gives 25 after rounding to Integer.
-                iTemp2 = (dData(iG, ii) - dMin) / dRange * 48
+                If dRange > 0.0 Then
+                    iTemp2 = (dData(iG, ii) - dMin) / dRange * 48
+                Else
+                    iTemp2 = 0
+                End If
                 iDotPlotData(iG, iTemp2) += 1
             Next ii
         Next iG
@@ -893,10 +897,9 @@ Module modDescriptive
             If dQuartile(i, 1) >= dLower And dQuartile(i, 1) < dUpper Then iBoxLoc(2) = jj
             If dQuartile(i, 2) >= dLower And dQuartile(i, 2) < dUpper Then iBoxLoc(3) = jj
             If dQuartile(i, 3) >= dLower And dQuartile(i, 3) < dUpper Then iBoxLoc(4) = jj
-            ' The maximum and the mean use a strict lower bound. An index that no cell matches
-            ' keeps its default of 0.
-            If (dMax(i) > dLower) And (dMax(i) < dUpper) Then iBoxLoc(5) = jj
-            If dMean(i) > dLower And dMean(i) < dUpper Then iMean = jj
+            ' An index that no cell matches keeps its default of 0.
+            If (dMax(i) >= dLower) And (dMax(i) < dUpper) Then iBoxLoc(5) = jj
+            If dMean(i) >= dLower And dMean(i) < dUpper Then iMean = jj
         Next jj
         For jj = 0 To 48 ' x-axis
             For kk = 1 To 3 ' y-axis
@@ -970,7 +973,7 @@ Module modDescriptive
             If (dQuartile(i, 1) >= dLower) And (dQuartile(i, 1) < dUpper) Then iBoxLoc(2) = jj
             If dQuartile(i, 2) >= dLower And dQuartile(i, 2) < dUpper Then iBoxLoc(3) = jj
             If dQuartile(i, 3) >= dLower And dQuartile(i, 3) < dUpper Then iBoxLoc(4) = jj
-            If dMean(i) > dLower And dMean(i) < dUpper Then iMean = jj
+            If dMean(i) >= dLower And dMean(i) < dUpper Then iMean = jj
         Next jj
         For jj = 0 To 48 ' x-axis
             For kk = 1 To 3 ' y-axis
@@ -993,7 +996,11 @@ Module modDescriptive
             ' Dividing by the column width and rounding to Integer puts a value in the nearest
             ' column, matching the half-width cells used for the quartiles. Values past either end
             ' are clamped to columns 0 and 48.
-            kk = (dDataSorted(i, jj) - dLoc) / dMarkInterval
+            If dMarkInterval > 0.0 Then
+                kk = (dDataSorted(i, jj) - dLoc) / dMarkInterval
+            Else
+                kk = 0
+            End If
             If kk < 0 Then kk = 0
             If kk > 48 Then kk = 48
             ' The fences are Q1 - 1.5*IQR and Q3 + 1.5*IQR. With Q1 = 10 and Q3 = 20 they are -5
@@ -1011,7 +1018,11 @@ Module modDescriptive
         ' value inside it overwrites the whisker end, so the last in-fence value in sorted order
         ' ends the whisker.
         For jj = 1 To iBoxL
-            kk = (dDataSorted(i, jj) - dLoc) / dMarkInterval
+            If dMarkInterval > 0.0 Then
+                kk = (dDataSorted(i, jj) - dLoc) / dMarkInterval
+            Else
+                kk = 0
+            End If
             If kk < 0 Then kk = 0
             If kk > 48 Then kk = 48
             If dDataSorted(i, jj) > dQuartile(i, 3) + 1.5 * dQ13 Then
