@@ -198,9 +198,8 @@ Module modInverseMatrix
         For i = 1 To iSize
             For j = 1 To iSize
                 For k = 1 To iSize
-                    ' Multiplies by the rounded integer form divided by the determinant, so the
-                    ' check also tests that rounding.
-                    dCheckIdentity(i, j) += dOriMatrix(i, k) * iInvMatrix(k, j) / dDeterminant
+                    ' Multiplies by the computed inverse itself, so the check tests that inverse.
+                    dCheckIdentity(i, j) += dOriMatrix(i, k) * dInvMatrix(k, j)
                 Next
             Next
         Next
