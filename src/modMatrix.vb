@@ -48,7 +48,7 @@ Module modMatrix
                         ' This is perhaps wrong, since the matrix does not have a linear dependence.
                         dIdentity(N, j) = dIdentity(N, j) + dIdentity(m, j)
                         dCVi(N, j) = dCVi(N, j) + dCVi(m, j)
-                        If dIdentity(N, N) <> 0 Then
+                        If j = iSize AndAlso dIdentity(N, N) <> 0 Then
                             Exit For
                         End If
                     Next j
