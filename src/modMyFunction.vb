@@ -932,7 +932,7 @@ Module modMyFunction
         Dim dPro As Double
         findSumXY = 0.0#
         For i = 1 To l
-            dPro = dData(1, i) * dData(2, i)
+            dPro = dData(G1, i) * dData(G2, i)
             findSumXY += dPro
         Next i
     End Function
@@ -1040,7 +1040,7 @@ Module modMyFunction
         Dim l As Integer = iElement(iGr)
         is0and1Only = False
         For i = 1 To l
-            If dData(2, i) = 0.0 Or dData(2, i) = 1.0 Then
+            If dData(iGr, i) = 0.0 Or dData(iGr, i) = 1.0 Then
                 is0and1Only = True
             Else
                 is0and1Only = False
