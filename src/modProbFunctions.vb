@@ -1197,9 +1197,9 @@ finish:
         If Not ((q <= zero) Or (IFault = 1)) Then
 
             G = stepSize * r ^ (-1 * fifth)
-            GMID = half + Math.Log(r)
+            GMID = half * Math.Log(r)
             R1 = r - one
-            C = Math.Log(r * 9 * cvmax)
+            C = Math.Log(r * G * cvmax)
 
             If Not (v > vmax) Then
                 H = stepSize * v ^ (-1 * half)
@@ -1208,8 +1208,8 @@ finish:
                 If v = two Then C = cv2
                 If Not (v = one Or v = two) Then
                     C = Math.Sqrt(V2) * cc(1) / (one + ((cc(2) / V2 + cc(3)) / V2 + cc(4)) / V2)
-                    C = Math.Log(C * r * G * H)
                 End If
+                C = Math.Log(C * r * G * H)
             End If
 
             GSTEP = G
@@ -1507,9 +1507,8 @@ L20:
         FF(33) = 1.0
 
         XX = DF / 2.0 - 1.0
-        ' Assigning a Double to an Integer rounds halves to the even integer, so DF = 5 gives XX =
-        ' 1.5 and K = 2.
-        K = XX
+        ' Int drops the fractional part, so DF = 5 gives XX = 1.5 and K = 1.
+        K = Int(XX)
 
         V1 = 0.0
 
@@ -1563,7 +1562,7 @@ L20:
                 For L = 1 To 2
                     If (L = 2) Then W = U
                     ABD = Math.Abs(W)
-                    PDF = 0.39894228 * Math.Exp(-1 * ABD / 2.0)
+                    PDF = 0.39894228 * Math.Exp(-1 * ABD * ABD / 2.0)
                     If (ABD > 3.7) Then
                         PR(L) = PDF * (Math.Sqrt(4.0 + ABD * ABD) - ABD) / 2.0
                     Else
