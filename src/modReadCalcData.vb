@@ -104,7 +104,11 @@ Module modReadCalcData
         Call chooseOnlyInside()
         Call deleteTwoBrackets()
         'to find the number of groups and set the size of arrays
+        isLegalData2 = True
         Call howManyGroup()
+        If isLegalData2 = False Then
+            Exit Sub
+        End If
 
         'for each group, to find the number of data and put their address
         Call howManyElement()
@@ -199,7 +203,11 @@ Module modReadCalcData
         Call chooseOnlyInside()
         Call deleteTwoBrackets()
         'to find the number of groups and set the size of arrays
+        isLegalData2 = True
         Call howManyGroup()
+        If isLegalData2 = False Then
+            Exit Sub
+        End If
 
         'for each group, to find the number of data and put their address
         Call howManyElement()
