@@ -62,7 +62,7 @@ errorParadigm2:
     'Make the data can be read more easy
     Private Sub makeMiddleParen()
         ''' remove Enter between data
-        sCode = Replace(sCode, vbCrLf, " ")
+        sCode = Replace(Replace(Replace(sCode, vbCrLf, " "), vbLf, " "), vbCr, " ")
         ''' remove " ." set data = " 0."
         sCode = Replace(sCode, " .", " 0.")
         ''' remove "{." set data = "{0."
@@ -149,13 +149,13 @@ errorParadigm2:
 
         ''''======>if there are four dimensional data it will be mistake
         For j = 1 To Len(sCode0) - 2
-            If Mid(sCode0, j, 3) = "012" Then
+            If Mid(sCode0, j, 3) = "123" Then
                 iFour = iFour + 1
             End If
         Next
         ' "010" means an outer group with no inner braces, and k is the number of outer groups, so
         ' at least 2 rows and 2 columns are required.
-        If i > 0 Or k < 2 Or iCol < 2 Or Not isLegalData Then
+        If i > 0 Or k < 2 Or iCol < 2 Or iFour > 0 Or Not isLegalData Then
             isLegalData2 = False  'data stop
         Else
             isLegalData2 = True
@@ -205,9 +205,9 @@ error_:
                 iTemp = iTemp + 1
             End If
             If iTemp = 2 Then
-                ' A value starts where a digit follows "{" or a space, matching the start test in
-                ' readData3.
-                If (sCodeTemp1 = "{" Or sCodeTemp1 = " ") And IsNumeric(sCodeTemp2) Then
+                ' A value starts where a digit or minus sign follows "{" or a space, matching the
+                ' start test in readData3.
+                If (sCodeTemp1 = "{" Or sCodeTemp1 = " ") And (IsNumeric(sCodeTemp2) Or sCodeTemp2 = "-") Then
                     iHighTemp = iHighTemp + 1
                 End If
             End If
@@ -252,9 +252,10 @@ error_:
 
 
             '' Reset the point of Header First number
-            If (sCodeTemp1 = "{" Or sCodeTemp1 = " ") And IsNumeric(sCodeTemp2) Then
+            If (sCodeTemp1 = "{" Or sCodeTemp1 = " ") And (IsNumeric(sCodeTemp2) Or sCodeTemp2 = "-") Then
                 k = j + 1
                 btypePos = True
+                btypeNeg = False
             End If
 
             '' Reset the Point of Negative
@@ -265,6 +266,14 @@ error_:
 
             '' Read the Data
             If (btypePos And btypeNeg) Then
+                ' Cells that countData found empty hold no values.
+                Do While iRowCol(i, m) = 0
+                    m = m + 1
+                    If m > iCol Then
+                        m = 1
+                        i = i + 1
+                    End If
+                Loop
                 iHighTemp = iHighTemp + 1
                 dData3(i, m, iHighTemp) = Val(Mid(sCode, k, iEnd - k + 1))
                 btypePos = False
