@@ -335,7 +335,7 @@ Module modReadSetData
                     Ja2Na(iCount) = sG2
                     Ja3Na(iCount) = sG3
                     sTmp = Replace(sTmp, "{", "")
-                    JaDa(iCount) = Val(sTmp)
+                    JaDa(iCount) = Val(Replace(sTmp, ",", "."))
                     sTmp = ""
                 Else
                     sTmp = sTmp & sA
