@@ -37,12 +37,15 @@ Module modRegGraph
         ' 1000 rows hold the residual plot, whose frame ends at y=790 with its labels below that.
         frmGraph.PictureBox1.Height = 1000
         'pictureBox image
+        If g IsNot Nothing Then g.Dispose()
+        Dim oldB As Image = b
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         'set up graphics from the image
         g = System.Drawing.Graphics.FromImage(b)
         ' The PictureBox shows the same bitmap that g draws on, so later routines add to this
         ' image.
         frmGraph.PictureBox1.Image = b
+        If oldB IsNot Nothing Then oldB.Dispose()
         'Clear the canvas and sets background of white
         g.Clear(System.Drawing.Color.White)
     End Sub
@@ -621,6 +624,7 @@ Module modRegGraph
         xRange = dMaxX - dMinX
         'Obtain the range of y variable
         yRange = dMaxY - dMinY
+        If yRange = 0 Then yRange = 1
         'Obtain the number of groups
         kGroupSu = Ja1Su
         'Loop counter k for each X variable
