@@ -341,7 +341,7 @@ Module modRegMulti
 
         sBuf = sBuf & "  y = " & writeDouble(iDeci, dKof)
         If dAofb > 0.0# Then
-            sBuf = sBuf + " + "
+            sBuf = sBuf + " * "
         Else
             sBuf = sBuf + " - "
         End If
@@ -893,7 +893,7 @@ ErrorFound:
         For i = 2 To iBetaSu
             str &= writeStringRight(iLen(i - 1) + 4, sVariables(i))
         Next i
-        str &= writeStringRight(iBetaSu + 4, "Y")
+        str &= writeStringRight(iLen(iBetaSu) + 4, "Y")
         str &= "        95% CI FOR Yp" & vbCrLf
         str &= vbCrLf
 
