@@ -180,6 +180,18 @@ Public Class AnovaTests
         Has(Job("[Dose] = { 1 1 1 1 2 2 2 2 3 3 3 3 4 4 4 4 } [Alive] = { 0 0 0 1 0 0 1 1 0 1 1 1 1 1 1 1 }",
                 Function(m) m.SimpleLogisticRegressionToolStripMenuItem, Sub() Ui.Forms.dlgBinaryLogisticReg.OK_Button.PerformClick()),
             "LN(Y / (1 - Y)) = -3.747771 + 2.02894(X)", "T = 9.994081")
+        ' the same fit with the chart on and a one-point domain
+        Has(Job("[Dose] = { 1 1 1 1 2 2 2 2 3 3 3 3 4 4 4 4 } [Alive] = { 0 0 0 1 0 0 1 1 0 1 1 1 1 1 1 1 }",
+                Function(m) m.SimpleLogisticRegressionToolStripMenuItem,
+                Sub()
+                    With Ui.Forms.dlgBinaryLogisticReg
+                        .CheckBoxGraphic.Checked = True
+                        .TextBoxMin.Text = "2"
+                        .TextBoxMax.Text = "2"
+                        .OK_Button.PerformClick()
+                    End With
+                End Sub),
+            "LN(Y / (1 - Y)) = -3.747771 + 2.02894(X)", "T = 9.994081")
     End Sub
 
     <Fact>
