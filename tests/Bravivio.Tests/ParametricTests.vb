@@ -218,6 +218,17 @@ Public Class ParametricTests
         Assert.True(Drawn())
     End Sub
 
+    <Theory>
+    <InlineData("LinearToolStripMenuItem")>
+    <InlineData("QuadraticToolStripMenuItem")>
+    <InlineData("SquareRootToolStripMenuItem")>
+    <InlineData("LogarithmicToolStripMenuItem")>
+    Public Sub SimpleRegressionWithEqualY(ByVal item As String)
+        Ui.Menu("[X] = { 1 2 3 4 5 6 7 8 }" & vbCrLf & "[Y] = { 5 5 5 5 5 5 5 5 }", Entry(item))
+        Ok(Of Form)()
+        Assert.Contains("PERFECT REGRESSION!", R())
+    End Sub
+
     <Fact>
     Public Sub ExponentialRegressionWithANegativeMinimum()
         Ui.Menu("[X] = { 1 2 3 4 5 6 }" & vbCrLf & "[Y] = { -2 0.5 4 9 17 30 }", Function(m) m.ExponentialToolStripMenuItem)
