@@ -230,6 +230,15 @@ Public Class ParametricTests
     End Sub
 
     <Fact>
+    Public Sub SigmoidRegressionWithAWiderYAxis()
+        Ui.Menu("[X] = { 1 2 3 4 5 6 7 8 }" & vbCrLf & "[Y] = { 2 5 12 26 48 70 85 93 }", Function(m) m.LogisticSigmoidToolStripMenuItem)
+        Ok(Of dlgRegSimpleSigmoid)(Sub(d) d.TextBoxMaxY.Text = "200")
+        ' The program's search for M in [93, 186], redone in python: M = 98.505465 (SSE 0.1154; a scan
+        ' of M puts the least SSE at 98.51), LN(M / Y - 1) = 4.841477 - 0.956663X.
+        Assert.Equal(98.505465, After("Y = "), 0.0001)
+    End Sub
+
+    <Fact>
     Public Sub ExponentialRegressionWithANegativeMinimum()
         Ui.Menu("[X] = { 1 2 3 4 5 6 }" & vbCrLf & "[Y] = { -2 0.5 4 9 17 30 }", Function(m) m.ExponentialToolStripMenuItem)
         Ok(Of dlgRegSimpleExponential)(Sub(d) d.TextBoxLowerLimit.Text = "-5")
