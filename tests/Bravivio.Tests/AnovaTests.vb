@@ -287,6 +287,15 @@ Public Class AnovaTests
                                         End Sub))
         Assert.Equal(40, r.Length)
         Assert.All(r, Sub(x) Assert.True(x >= 5 AndAlso x <= 8 AndAlso x = Math.Floor(x)))
+        ' negative bounds stay negative
+        r = Numbers(Job("", Function(m) m.RandomNumbersToolStripMenuItem,
+                        Sub()
+                            Ui.Forms.dlgRandomNumber.txtFrom.Text = "-8"
+                            Ui.Forms.dlgRandomNumber.txtTo.Text = "-5"
+                            Ui.Forms.dlgRandomNumber.txtHowMany.Text = "40"
+                            Ui.Forms.dlgRandomNumber.OK_Button.PerformClick()
+                        End Sub))
+        Assert.All(r, Sub(x) Assert.True(x >= -8 AndAlso x <= -5))
         ' 400 draws of N(50, 10): the mean is within 3 of 50 (six standard errors)
         r = Numbers(Job("", Function(m) m.RandomNumbersFromNormalDistributionToolStripMenuItem,
                         Sub()
