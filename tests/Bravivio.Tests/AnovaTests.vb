@@ -306,6 +306,14 @@ Public Class AnovaTests
                         End Sub))
         Assert.Equal(400, r.Length)
         Assert.InRange(r.Average(), 47.0, 53.0)
+        ' a mean with nine significant digits is kept whole
+        Has(Job("", Function(m) m.RandomNumbersFromNormalDistributionToolStripMenuItem,
+                Sub()
+                    Ui.Forms.dlgRandomNumberNormal.txtMean.Text = "1234567.89"
+                    Ui.Forms.dlgRandomNumberNormal.txtSD.Text = "1"
+                    Ui.Forms.dlgRandomNumberNormal.txtHowMany.Text = "5"
+                    Ui.Forms.dlgRandomNumberNormal.OK_Button.PerformClick()
+                End Sub), "WITH MEAN 1234567.89 AND")
     End Sub
 
     Private Shared Function After(ByVal text As String, ByVal label As String) As Double
