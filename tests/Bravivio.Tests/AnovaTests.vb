@@ -342,6 +342,12 @@ Public Class AnovaTests
                     Ui.Forms.dlgPoisson.txtM.Text = "2.5"
                     Ui.Forms.dlgPoisson.OK_Button.PerformClick()
                 End Sub), "P(X =   2) = 0.2565")
+        ' m = 200: the table reaches past the mean, so P(X >= 0) = 1
+        Has(Job("", Function(m) m.PoissonProbabilityToolStripMenuItem,
+                Sub()
+                    Ui.Forms.dlgPoisson.txtM.Text = "200"
+                    Ui.Forms.dlgPoisson.OK_Button.PerformClick()
+                End Sub), "P(X >=  0) = 1.0000")
     End Sub
 
     <Fact>
