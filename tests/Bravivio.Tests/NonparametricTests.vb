@@ -67,6 +67,9 @@ Public Class NonparametricTests
     Public Sub FlignerPolicelloTest()
         Has(Test(Two, Function(m) m.FlignerPolicelloTestToolStripMenuItem1, Function() Ui.Forms.dlgFlignerPolicelloTest.OK_Button),
             "= -1.326978", "342 / 1716 = 0.199301", "P(>|z|) = 0.184516")
+        ' A group of two has no row in the Fligner-Policello table, so no table range is given.
+        Assert.DoesNotContain("Fligner-Policello Table", Test("[A] = { 3 6 }" & vbLf & "[B] = { 1 4 5 7 8 }",
+                 Function(m) m.FlignerPolicelloTestToolStripMenuItem1, Function() Ui.Forms.dlgFlignerPolicelloTest.OK_Button))
     End Sub
 
     <Fact>
