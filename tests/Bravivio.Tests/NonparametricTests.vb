@@ -91,6 +91,11 @@ Public Class NonparametricTests
                  Function(m) m.WilcoxonSignedRankTestPairedSamplesToolStripMenuItem, Function() Ui.Forms.dlgWilcoxonSignedRankPairedSample.OK_Button,
                  Sub() Ui.Forms.dlgWilcoxonSignedRankPairedSample.cboWhich.Text = "is greater than"),
             "W = |sum of signed rank| = 18", "P(<Z) = 0.889758", "W' = sum of positive ranks = 27", "P(<Z) = 0.896211")
+        ' 1100 pairs, D = -1 .. -600 and +601 .. +1100: W = 425250 - 180300, SD(W) = (1100 * 1101 * 2201 / 6) ^ 0.5.
+        Has(Test("[X] = { " & String.Join(" ", Enumerable.Range(1, 1100).Select(Function(i) 3 * i)) & " }" & vbLf &
+                 "[Y] = { " & String.Join(" ", Enumerable.Range(1, 1100).Select(Function(i) If(i <= 600, 2, 4) * i)) & " }",
+                 Function(m) m.WilcoxonSignedRankTestPairedSamplesToolStripMenuItem, Function() Ui.Forms.dlgWilcoxonSignedRankPairedSample.OK_Button),
+            "W = |sum of signed rank| = 244950", "SD(W) = (Nr(Nr+1)(2Nr+1)/6)^0.5 = 21077.757234", "Z = (W - E(W)) / SD(W) = 11.621232")
     End Sub
 
     <Fact>
