@@ -120,6 +120,10 @@ Public Class NonparametricTests
         Has(Test("[Low] = { 12 15 14 15 11 }" & vbLf & "[Mid] = { 15 17 16 19 15 18 }" & vbLf & "[High] = { 18 21 19 23 20 }",
                  Function(m) m.JonckheereTerpstraTestToolStripMenuItem1, Function() Ui.Forms.dlgJonckheere.OK_Button),
             "P = 78", "S = 78 - 1 = 77", "Z = 77 / (423.52381 ^ 0.5) = 3.741552")
+        ' 100 values, each of five values ten times per group: S = 1500 - 600, Var(S) with the tie terms worked out apart.
+        Has(Test("[Low] = { " & String.Join(" ", Enumerable.Repeat("1 2 3 4 5", 10)) & " }" & vbLf & "[High] = { " & String.Join(" ", Enumerable.Repeat("2 3 4 5 6", 10)) & " }",
+                 Function(m) m.JonckheereTerpstraTestToolStripMenuItem1, Function() Ui.Forms.dlgJonckheere.OK_Button),
+            "S = 1500 - 600 = 900", "Z = 900 / (81313.131313 ^ 0.5) = 3.156183")
     End Sub
 
     <Fact>
