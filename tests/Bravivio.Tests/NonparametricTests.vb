@@ -216,6 +216,14 @@ Public Class NonparametricTests
         Has(Test("[Male] = { yes no yes yes no yes no yes }" & vbLf & "[Female] = { no no yes no yes no no yes no no }",
                  Function(m) m.TwoSampleProportionTestToolStripMenuItem, Function() Ui.Forms.dlgCat2SamplePtest.OK_Button),
             "Z = -0.325 / 0.235702 = -1.378858", "P(>|Z|) = 0.167939")
+        ' An emptied total box falls back to the counts of the chosen category: 'yes' gives 5 / 8 and 3 / 10.
+        Has(Test("[Male] = { yes no yes yes no yes no yes }" & vbLf & "[Female] = { no no yes no yes no no yes no no }",
+                 Function(m) m.TwoSampleProportionTestToolStripMenuItem, Function() Ui.Forms.dlgCat2SamplePtest.OK_Button,
+                 Sub()
+                     Ui.Forms.dlgCat2SamplePtest.cboCat.Text = "yes"
+                     Ui.Forms.dlgCat2SamplePtest.txtTotal1.Text = ""
+                 End Sub),
+            "Z = 0.325 / 0.235702 = 1.378858")
     End Sub
 
     <Fact>
