@@ -108,6 +108,10 @@ Public Class AnovaTests
     Public Sub McNemarAndCochranQ()
         Has(Job("[Yes] = { 20 10 } [No] = { 4 30 }", Function(m) m.McNemarTestToolStripMenuItem, Sub() Ui.Forms.dlgMcNemar.OK_Button.PerformClick()),
             "ChiSq = (10 - 4) ^ 2 / (10 + 4) = 2.571429", "P(>ChiSq) = 0.108809 > 0.05")
+        ' no discordant pairs: the corrected statistics stay at zero, p = 1
+        Dim agree As String = Job("[Yes] = { 20 0 } [No] = { 0 30 }", Function(m) m.McNemarTestToolStripMenuItem, Sub() Ui.Forms.dlgMcNemar.OK_Button.PerformClick())
+        Has(agree, "ChiSq = (|0 - 0| - 0.5) ^ 2 / (0 + 0) = 0", "ChiSq = (|0 - 0| - 1) ^ 2 / (0 + 0) = 0")
+        Assert.DoesNotContain("Reject", agree)
         ' one group shows the layout help instead of failing
         Has(Job("[A] = { 45 25 }", Function(m) m.McNemarTestToolStripMenuItem), "HOW TO USE THE McNEMAR TEST?")
         ' Q = 3 * 2 * 8 / 8 = 6, chi-square(2) tail e^-3 = 0.049787; the same with groups as treatments
