@@ -305,6 +305,10 @@ Public Class ParametricTests
         Ui.Menu("[V] = { 12.2 7.8 13 15.3 11 16 14.1 8.5 }", Function(m) m.WilcoxonSignedRankTestOneSampleToolStripMenuItem1)
         Ok(Of dlgWilcoxonSignedRankOneSample)(Sub(d) d.txtHypoMedian.Text = "10")
         Assert.Equal(1.75035, After("Z = (30.5 - 18) / 7.141428 ="), 0.000001)
+        ' T+ = T- = 3 of n = 3: twice P(T <= 3) = 2 * 5 / 8 is more than 1, so the p-value is 1.
+        Ui.Menu("[U] = { 11 12 7 }", Function(m) m.WilcoxonSignedRankTestOneSampleToolStripMenuItem1)
+        Ok(Of dlgWilcoxonSignedRankOneSample)(Sub(d) d.txtHypoMedian.Text = "10")
+        Assert.Equal(1, After("P(<=3 or >=3) ="), 0.000001)
     End Sub
 
     <Fact>
