@@ -52,6 +52,10 @@ Public Class AnovaTests
         Has(Job("[Female] = { 92 85 89 91 94 88 } [Male] = { 98 88 84 92 90 }", Function(m) m.TTestIndependentSamplesToolStripMenuItem,
                 Sub() Ui.Forms.dlgTwoT.OK_Button.PerformClick()),
             "= -0.223326", "P(>|t|) = 0.828268")
+        ' the Z working divides by (s1^2/n1 + s2^2/n2)^0.5, as its result -0.213352 does
+        Has(Job("[Female] = { 92 85 89 91 94 88 } [Male] = { 98 88 84 92 90 }", Function(m) m.TTestIndependentSamplesToolStripMenuItem,
+                Sub() Ui.Forms.dlgTwoT.OK_Button.PerformClick()),
+            "= -0.566667 / (10.166666/6 + 26.800004/5)^0.5", "= -0.213352")
     End Sub
 
     <Fact>
