@@ -64,6 +64,13 @@ Public Class AnovaTests
         Has(Job("[Before] = { 72 80 68 75 90 84 } [After] = { 70 76 69 70 85 80 }", Function(m) m.PairedTTestToolStripMenuItem1,
                 Sub() Ui.Forms.dlgPairedT.OK_Button.PerformClick()),
             "t = 3.166667 / 0.945751 = 3.34831", "P(>|T|) = 0.020366 < 0.05")
+        ' an alternative typed into the box that matches no item is taken as two-sided
+        Has(Job("[Before] = { 72 80 68 75 90 84 } [After] = { 70 76 69 70 85 80 }", Function(m) m.PairedTTestToolStripMenuItem1,
+                Sub()
+                    Ui.Forms.dlgPairedT.cboWhich.Text = "not equal"
+                    Ui.Forms.dlgPairedT.OK_Button.PerformClick()
+                End Sub),
+            "Ha: Population mean 1 is not equal to population mean 2", "P(>|T|) = 0.020366 < 0.05")
     End Sub
 
     <Fact>
