@@ -370,6 +370,9 @@ Public Class AnovaTests
         ' numpy: det 18, inverse = [[11 -4 1] [-4 8 -2] [1 -2 5]] / 18
         Has(Job("[R1] = { 2 1 0 } [R2] = { 1 3 1 } [R3] = { 0 1 4 }", Function(m) m.InverseToolStripMenuItem),
             "DETERMINANT = 18", "1/18 {     -4      8     -2 }")
+        ' inverse [[4 -1] [-1 0.5]]: the check multiplies by it, not by its rounded adjugate
+        Dim check As String = Job("{ 0.5 1 } { 1 4 }", Function(m) m.InverseToolStripMenuItem)
+        Has(check.Substring(check.IndexOf("FOR CHECKING")), "{     1     0 }", "{     0     1 }")
         Has(Job("{ 1 2 } { 2 4 }", Function(m) m.InverseToolStripMenuItem), "Inverse matrix does not exist!")
     End Sub
 
