@@ -121,6 +121,13 @@ Public Class ParametricTests
         Assert.Equal(2.604729, After("Test Statistic(TS) = (65.5 - 62) / 1.34371 ="), 0.000001)
         Assert.Equal(0.004597, After("P(Z>2.604729) ="), 0.000001)
         Assert.Equal(0.014258, After("P(t>2.604729) ="), 0.000001)
+        ' an SD box holding no number falls back to the sample SD
+        Ui.Menu(A, Function(m) m.OneGroupTTestToolStripMenuItem)
+        Ok(Of dlgOneT)(Sub(d)
+                           d.txtHypoMean.Text = "62"
+                           d.txtSD.Text = "unknown"
+                       End Sub)
+        Assert.Equal(2.604729, After("Test Statistic(TS) = (65.5 - 62) / 1.34371 ="), 0.000001)
     End Sub
 
     <Fact>
