@@ -83,6 +83,11 @@ Public Class AnovaTests
         Has(Job("[P1] = { 5.1 4.8 6.0 5.5 5.9 4.7 } [P2] = { 6.3 7.1 6.8 7.4 } [P3] = { 4.2 4.9 3.8 4.4 5.0 4.1 4.6 } [P4] = { 5.8 6.2 5.4 6.6 6.0 }",
                 Function(m) m.OneWayANOVAToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
             "  Mean       5.33        6.9       4.43          6")
+        ' DF error 2: Tukey q = 4 / (0.5 / 2)^0.5 = 8; AS 190.2 gives P(>q) = 0.0301 (exact, as the
+        ' two-sided t-test with 2 df at t = 8 / 2^0.5: 0.0299)
+        Has(Job("[A] = { 1 2 } [B] = { 5 6 }", Function(m) m.OneWayANOVAToolStripMenuItem1,
+                Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
+            "0.0301    Significant")
     End Sub
 
     <Fact>
