@@ -104,6 +104,12 @@ Public Class AnovaTests
         Has(Job("[F][M] = { 90 88 78 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 }",
                 Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick()),
             "Error         10       128.08", "Total         13       212.93")
+        ' decimal comma: column means (90.5 + 88 + 78 + 84 + 356) / 8 = 87.0625 and 85.75
+        Ui.Run(Sub() isDecimalComma = True)
+        Dim comma As String = Job("[F][M] = { 90,5 88 78 84 } [F][L] = { 88 86 91 92 } [M][M] = { 90 92 86 88 } [M][L] = { 84 84 82 79 }",
+                Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick())
+        Ui.Run(Sub() isDecimalComma = False)
+        Has(comma, "87,06", "86,41")
     End Sub
 
     <Fact>
