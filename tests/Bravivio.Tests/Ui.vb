@@ -27,6 +27,8 @@ Module Ui
             File.Delete(Application.StartupPath & "\mylastjob.ini")
         End If
         main = Nothing
+        ' A restart waits for its own frmMain_Load: the flag is still set from the run before.
+        bRealKey = False
         appThread = New Thread(Sub() Global.Bravivio.My.MyProject.Application.Run(New String() {}))
         appThread.SetApartmentState(ApartmentState.STA)
         appThread.IsBackground = True
