@@ -223,7 +223,7 @@ Public Class dlgRegSimpleCubic
 
         For j = 1 To Xincrement
             iNoDotsX = Int((dData(1, j) - dMinX) / dXStep)
-            iNoDotsY = Int((dData(2, j) - dMinY) / dYStep)
+            iNoDotsY = If(dYStep > 0, Int((dData(2, j) - dMinY) / dYStep), 0)
             ' A point past either edge is put in the top-right cell. x = dMaxX gives exactly
             ' column 60, which is still inside.
             If iNoDotsX > Xmax Or iNoDotsY > Ymax Then
@@ -252,7 +252,7 @@ Public Class dlgRegSimpleCubic
             YOnCubic = YOnCubic + ((dMinX + i * dXStep) ^ 3) * dBeta(4, 1)
             ' Integer assignment rounds here, while the data points above use Int, which
             ' truncates. The two can differ by one cell.
-            YAxisGrid = (YOnCubic - dMinY) / dYStep
+            YAxisGrid = If(dYStep > 0, (YOnCubic - dMinY) / dYStep, 0)
             If YAxisGrid >= 0 And YAxisGrid <= Ymax Then
                 ' The curve only fills blank cells, so data counts stay visible.
                 If Str(YAxisGrid, i) = " " Then Str(YAxisGrid, i) = "-"
