@@ -325,7 +325,7 @@ Public Class dlgRegSimpleRational
 
         For i = 1 To iPt
             iXlocation = Int((dData(1, i) - dMinX) / dScaleX)
-            iYlocation = Int((dData(2, i) - dMinY) / dScaleY)
+            iYlocation = If(dScaleY > 0, Int((dData(2, i) - dMinY) / dScaleY), 0)
 
             ' A point beyond either upper limit is counted in the top-right cell.
             If iXlocation > iCol Or iYlocation > k Then
@@ -354,7 +354,7 @@ Public Class dlgRegSimpleRational
 
             ' This assignment rounds to the nearest row, while the data points above use Int,
             ' which truncates.
-            iYlocation = (dYinterval - dMinY) / dScaleY
+            iYlocation = If(dScaleY > 0, (dYinterval - dMinY) / dScaleY, 0)
 
             If iYlocation >= 0 And iYlocation <= k Then
                 ' The curve never overwrites a data count, and curve points outside the Y range
