@@ -372,7 +372,7 @@ Public Class dlgRegSimpleExponential
             ' 60 with interval 1 puts x = 60 in column 60. Any point past either edge is put in
             ' the top-right cell.
             j = Int((dData(1, i) - dMinX) / dIntervalX)
-            k = Int((dData(2, i) - dMinY) / dIntervalY)
+            k = If(dIntervalY > 0, Int((dData(2, i) - dMinY) / dIntervalY), 0)
 
             If (j > n Or k > m) Then
                 j = n
@@ -398,7 +398,7 @@ Public Class dlgRegSimpleExponential
         For j = 0 To n
             dTemp = dBeta(1, 1) + (dMinX + j * dIntervalX) * dBeta(2, 1)
             dTemp = dLower + 2.718281828459045# ^ dTemp
-            i = CInt((dTemp - dMinY) / dIntervalY)
+            i = If(dIntervalY > 0, CInt((dTemp - dMinY) / dIntervalY), 0)
 
             If (i >= 0 And i <= m) Then
                 If (y(i, j) = " ") Then
