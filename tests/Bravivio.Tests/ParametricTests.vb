@@ -230,6 +230,9 @@ Public Class ParametricTests
     <InlineData("QuadraticToolStripMenuItem")>
     <InlineData("SquareRootToolStripMenuItem")>
     <InlineData("LogarithmicToolStripMenuItem")>
+    <InlineData("CubicToolStripMenuItem")>
+    <InlineData("RationalToolStripMenuItem")>
+    <InlineData("ExponentialToolStripMenuItem")>
     Public Sub SimpleRegressionWithEqualY(ByVal item As String)
         Ui.Menu("[X] = { 1 2 3 4 5 6 7 8 }" & vbCrLf & "[Y] = { 5 5 5 5 5 5 5 5 }", Entry(item))
         Ok(Of Form)()
