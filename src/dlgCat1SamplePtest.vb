@@ -190,8 +190,8 @@ Public Class dlgCat1SamplePtest
                 iLess = iElement(1)
             End If
         Catch e As Exception
-            iFreq = iSameData(1, 1)
             iLess = iElement(1)
+            findFrequency()
         End Try
 
         sCat = cboCat.Text
