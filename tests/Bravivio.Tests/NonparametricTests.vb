@@ -209,6 +209,14 @@ Public Class NonparametricTests
         Dim r As String = Test("{ yes no yes yes no yes no yes yes yes yes yes }", Function(m) m.OneSampleProportionTestToolStripMenuItem,
                                Function() Ui.Forms.dlgCat1SamplePtest.OK_Button, Sub() Ui.Forms.dlgCat1SamplePtest.cboCat.Text = "yes")
         Has(r, "= 9 / 12 = 0.75", "P(Z < -1.732051 or Z > 1.732051) = 0.083264" & vbCrLf & vbCrLf & "    Fail to reject", "p-value = 0.145996")
+        ' An emptied total box falls back to the count of the chosen category: 'yes' gives 9 / 12.
+        Has(Test("{ yes no yes yes no yes no yes yes yes yes yes }", Function(m) m.OneSampleProportionTestToolStripMenuItem,
+                 Function() Ui.Forms.dlgCat1SamplePtest.OK_Button,
+                 Sub()
+                     Ui.Forms.dlgCat1SamplePtest.cboCat.Text = "yes"
+                     Ui.Forms.dlgCat1SamplePtest.txtTotal.Text = ""
+                 End Sub),
+            "= 9 / 12 = 0.75")
     End Sub
 
     <Fact>
