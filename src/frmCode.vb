@@ -96,7 +96,8 @@ Public Class frmCode
                     If .CheckFileExists And .CheckPathExists Then ' If Files & Paths Exists Then..
 
                         sFile = .FileName
-                        ' Reads with the system ANSI code page.
+                        ' Reads with the system ANSI code page unless a byte-order mark is found. The
+                        ' data save handler below writes UTF-8 with a byte-order mark.
                         sR = New System.IO.StreamReader(sFile, System.Text.Encoding.Default)
                         Me.Text = "Data: " + showFileNameOnly(sFile)
 
@@ -149,7 +150,7 @@ Public Class frmCode
 
                     strFile = .FileName
                     Me.Text = "Data: " + showFileNameOnly(strFile)
-                    sW = New System.IO.StreamWriter(strFile)
+                    sW = New System.IO.StreamWriter(strFile, False, System.Text.Encoding.UTF8)
                     strFileData = richText.Text
                     sW.Write(strFileData)
                     sW.Close()
