@@ -88,6 +88,13 @@ Public Class AnovaTests
         Has(Job("[A] = { 1 2 } [B] = { 5 6 }", Function(m) m.OneWayANOVAToolStripMenuItem1,
                 Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
             "0.0301    Significant")
+        ' groups 2 to 11 alike, group 1 apart: its own grouping is listed, though "1 " ends "11 "
+        Dim eleven As String = "[G1] = { 50 51 52 }"
+        For k As Integer = 2 To 11
+            eleven &= " [G" & k & "] = { 10 11 12 }"
+        Next
+        Has(Job(eleven, Function(m) m.OneWayANOVAToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA.OK_Button.PerformClick()),
+            "   ( 2 3 4 5 6 7 8 9 10 11 )", "   ( 1 )")
     End Sub
 
     <Fact>
