@@ -131,6 +131,24 @@ Public Class AnovaTests
                     Ui.Forms.dlgANCOVA.OK_Button.PerformClick()
                 End Sub),
             "Covariate: Years", "= 15.427992", "P (>F) = 0.000369")
+        ' S's mean 10.5 lies on the edge of columns 10 and 11 of the scale 0..48 and is marked in 11
+        Dim edge As String = "[S][Salary] = { 0 10 11 21 } [S][Years] = { 2 7 12 14 }" & vbCrLf &
+            "[H][Salary] = { 20 30 48 40 } [H][Years] = { 28 17 6 19 }"
+        Has(Job(edge, Function(m) m.OneWayANCOVAToolStripMenuItem1,
+                Sub()
+                    Ui.Forms.dlgANCOVA.radioX.Checked = True
+                    Ui.Forms.dlgANCOVA.OK_Button.PerformClick()
+                End Sub),
+            "   |   |----|     *    |----|                              | S")
+        ' equal outcome values, with the graph: the zero range does not end the job
+        Has(Job("[S][Salary] = { 5 5 5 } [S][Years] = { 2 7 22 }" & vbCrLf & "[H][Salary] = { 5 5 5 } [H][Years] = { 28 17 6 }",
+                Function(m) m.OneWayANCOVAToolStripMenuItem1,
+                Sub()
+                    Ui.Forms.dlgANCOVA.radioX.Checked = True
+                    Ui.Forms.dlgANCOVA.CheckBoxGraphic.Checked = True
+                    Ui.Forms.dlgANCOVA.OK_Button.PerformClick()
+                End Sub),
+            "BOX-AND-WHISKER PLOTS for Salary")
     End Sub
 
     <Fact>
