@@ -173,6 +173,12 @@ Public Class DescriptiveTests
         Assert.Contains("          62       72.67       83.33          94", s)
         Assert.Contains("DOT PLOT FOR B", s)
         Assert.True(Drawn())
+        ' All values equal: the graph's range is taken as 1 instead of dividing by zero.
+        Ui.Menu("[E] = { 5 5 5 5 }", Function(m) m.DotPlotToolStripMenuItem)
+        ClearGraph()
+        Ui.Run(Sub() Ui.Forms.dlgDotPlot.OK_Button.PerformClick())
+        Assert.Contains("DOT PLOT FOR E", R())
+        Assert.True(Drawn())
     End Sub
 
     <Fact>
