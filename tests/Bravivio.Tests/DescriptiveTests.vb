@@ -193,6 +193,16 @@ Public Class DescriptiveTests
         Assert.Contains("  C Outliers: 1 200 ", s)
         Assert.True(Drawn(0, 999))
         Assert.True(Drawn(1000, 1999))
+        ' Columns 2 wide from 0: B's maximum 51 opens column 26, so its whisker runs from Q3 (15) to 26.
+        Ui.Menu("[A] = { 0 24 48 72 96 }" & vbCrLf & "[B] = { 0 10 20 30 51 }", Function(m) m.BoxandWhiskersToolStripMenuItem)
+        Ui.Run(Sub() Ui.Forms.dlgBoxAndWhiskers.OK_Button.PerformClick())
+        Assert.Contains("   |   |----|    |*   |----------|                         | B", R())
+        ' All values equal: the graph is drawn, not ended by a division by zero.
+        Ui.Menu("[E] = { 5 5 5 5 }", Function(m) m.BoxandWhiskersToolStripMenuItem)
+        ClearGraph()
+        Ui.Run(Sub() Ui.Forms.dlgBoxAndWhiskers.OK_Button.PerformClick())
+        Assert.Contains("       1       5       5       5       5       5", R())
+        Assert.True(Drawn(0, 999))
     End Sub
 
     <Fact>
