@@ -219,6 +219,13 @@ Public Class DescriptiveTests
         Assert.Contains("   20.0% (   2)   8*|58" & vbLf & "   10.0% (   1)   9 |4" & vbLf & "    0.0% (   0)   9*|", s)
         Assert.Contains("(Sorted)", s)
         Assert.Contains("Stem = numbers X 10 (* means stem with higher leaves)", s)
+        ' Tenths with interval 1: 3.3 / 0.1 is 32.99999999999999, still leaf 3.
+        Ui.Menu("[D] = { 3.3 4.1 5.6 4.8 }", Function(m) m.StemandLeafToolStripMenuItem)
+        Ui.Run(Sub()
+                   Ui.Forms.dlgStemAndLeaf.cboInterval.Text = "1"
+                   Ui.Forms.dlgStemAndLeaf.OK_Button.PerformClick()
+               End Sub)
+        Assert.Contains("   25.0% (   1)   3 |3" & vbLf & "   50.0% (   2)   4 |18" & vbLf & "   25.0% (   1)   5 |6", R())
     End Sub
 
     <Fact>
