@@ -579,6 +579,8 @@ Public Class dlgKernelDensity
         ' The bitmap height gives each selected kernel one panel of iGraphSize + 160 pixels, plus
         ' 50. For example, size 480 with two kernels gives 2 * 640 + 50 = 1330.
         frmGraph.PictureBox1.Height = (iGraphSize + 160) * iHowManyFunction + 50
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
