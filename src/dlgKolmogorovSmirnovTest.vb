@@ -917,6 +917,8 @@ Public Class dlgKolmogorovSmirnovTest
     Private Sub graphReady()
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = 1000
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         frmGraph.PictureBox1.Image = b
