@@ -1485,6 +1485,8 @@ Public Class dlgMANOVA
     ''' </summary>
     Private Sub graphReady()
         frmGraph.PictureBox1.Size = New System.Drawing.Size(1500, 3000)
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(CType(b, Image))
         frmGraph.PictureBox1.Image = CType(b, Image)
