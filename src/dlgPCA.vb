@@ -1134,6 +1134,8 @@ Public Class dlgPCA
         ' title and labels, plus 50 at the end. Example: size 480 and iPC 3 give 640 * 2 + 50 =
         ' 1330.
         frmGraph.PictureBox1.Height = (iGraphSize + 160) * (iPC - 1) + 50
+        If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
 
