@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Help texts of the ANOVA, t-test, ANCOVA, covariance, categorical, multivariate and study menus
-''' (frmMain.6.vb, frmMain.7.vb, dlgANCOVA.vb) and of Help > Which Test?.
+''' (frmMain.RemainingMenus.vb, frmMain.ManovaAndGTestMenus.vb, dlgANCOVA.vb) and of Help > Which Test?.
 ''' </summary>
 Module modHelpAnova
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Help texts of the Nonparametric and Categorical menus (frmMain.5.vb). Each is shown when the
+''' Help texts of the Nonparametric and Categorical menus (frmMain.NonparametricAndCategoricalMenus.vb). Each is shown when the
 ''' Data window is empty, when the Results window starts with "help", or when the data do not
 ''' fit the test.
 ''' </summary>

@@ -2,7 +2,7 @@ Option Explicit On
 
 ''' <summary>
 ''' Help texts of the Parametric menu, the simple and multiple regressions and the one-sample
-''' nonparametric tests (frmMain.4.vb). Each is shown when the Data window is empty, when the
+''' nonparametric tests (frmMain.ParametricMenu.vb). Each is shown when the Data window is empty, when the
 ''' Results window starts with "help", or when the data do not fit the test.
 ''' </summary>
 Module modHelpParametric

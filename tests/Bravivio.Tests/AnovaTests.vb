@@ -1,7 +1,7 @@
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' The menus of frmMain.6.vb and frmMain.7.vb: Descriptive Table and Covariance, t-tests, ANOVA,
+''' The menus of frmMain.RemainingMenus.vb and frmMain.ManovaAndGTestMenus.vb: Descriptive Table and Covariance, t-tests, ANOVA,
 ''' ANCOVA, the Categorical tests, Multivariate, Tables, Study, Tools, Windows and Help. Expected
 ''' figures were worked out apart from the program (scipy/numpy).
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The Nonparametric and Categorical menus (frmMain.5.vb). The expected figures were computed apart
+''' The Nonparametric and Categorical menus (frmMain.NonparametricAndCategoricalMenus.vb). The expected figures were computed apart
 ''' with python3 and scipy (stats.mannwhitneyu, kruskal, friedmanchisquare, ...) or, where scipy
 ''' has no such test, with numpy from the test's textbook formula.
 ''' </summary>

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The Parametric menu, the simple and multiple regressions and the one-sample nonparametric tests
-''' (frmMain.4.vb), driven through their dialogs. Expected figures were worked out apart from the
+''' (frmMain.ParametricMenu.vb), driven through their dialogs. Expected figures were worked out apart from the
 ''' program (scipy/numpy, or by hand where the comment says so).
 ''' </summary>
 Public Class ParametricTests
@@ -342,7 +342,7 @@ Public Class ParametricTests
     End Sub
 
     ''' <summary>
-    ''' Every menu entry of frmMain.4.vb shows its help text on an empty Data window, and the
+    ''' Every menu entry of frmMain.ParametricMenu.vb shows its help text on an empty Data window, and the
     ''' example data of that text run through the entry to a report.
     ''' </summary>
     <Fact>
