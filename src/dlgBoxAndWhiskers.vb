@@ -73,13 +73,12 @@ Public Class dlgBoxAndWhiskers
         ' by 1000, fit on the same bitmap, and grows to hold the vertical outlier plot and its names.
         frmGraph.PictureBox1.Width = Screen.PrimaryScreen.Bounds.Width
         frmGraph.PictureBox1.Height = Math.Max(2000, 1140 + iGroupSu * 30 + iBoxWhiskerSize + 25 + longestGroupNameLength())
-        Dim oldImage As Image = frmGraph.PictureBox1.Image
         If g IsNot Nothing Then g.Dispose()
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         g = Graphics.FromImage(b)
         ' Associate the Bitmap b with the PictureBox1
         frmGraph.PictureBox1.Image = b
-        If oldImage IsNot Nothing Then oldImage.Dispose()
         g.Clear(Color.White)
     End Sub
     Private Function longestGroupNameLength() As Integer

@@ -38,14 +38,13 @@ Module modRegGraph
         frmGraph.PictureBox1.Height = 1000
         'pictureBox image
         If g IsNot Nothing Then g.Dispose()
-        Dim oldB As Image = b
+        If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
         'set up graphics from the image
         g = System.Drawing.Graphics.FromImage(b)
         ' The PictureBox shows the same bitmap that g draws on, so later routines add to this
         ' image.
         frmGraph.PictureBox1.Image = b
-        If oldB IsNot Nothing Then oldB.Dispose()
         'Clear the canvas and sets background of white
         g.Clear(System.Drawing.Color.White)
     End Sub
