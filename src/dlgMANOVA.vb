@@ -1488,8 +1488,8 @@ Public Class dlgMANOVA
         If g IsNot Nothing Then g.Dispose()
         If b IsNot Nothing Then b.Dispose()
         b = New Bitmap(frmGraph.PictureBox1.Width, frmGraph.PictureBox1.Height)
-        g = Graphics.FromImage(CType(b, Image))
-        frmGraph.PictureBox1.Image = CType(b, Image)
+        g = Graphics.FromImage(b)
+        frmGraph.PictureBox1.Image = b
         g.Clear(Color.White)
     End Sub
 
