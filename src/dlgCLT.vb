@@ -404,7 +404,7 @@ Public Class dlgCLT
 
     End Sub
 
-    Private Sub cboNumberOfDice_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNumberOfDice.SelectedIndexChanged
+    Private Sub cboNumberOfDice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboNumberOfDice.SelectedIndexChanged
         lblProc1.Text = "1. When you roll " + Me.cboNumberOfDice.Text + " dice,"
 
     End Sub
