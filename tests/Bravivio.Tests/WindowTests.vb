@@ -8,6 +8,10 @@ Public Class WindowTests
         File.Delete(f)
         Ui.Post(Sub() item().PerformClick())
         Ui.AnswerDialog(f, "Save")
+        ' The handler writes the file after its dialog closes; once the file has begun, the
+        ' program's thread takes the next step only when the handler is done.
+        Ui.WaitFor(Function() File.Exists(f) AndAlso New FileInfo(f).Length > 0)
+        Ui.Run(Function() True)
     End Sub
 
     Private Shared Function DataText() As String
