@@ -375,11 +375,7 @@ Public Class dlgRegSimpleLinear
         For i = 1 To Element
             yp1 = Int((dData(1, i) - dMinX) / dH)
 
-            If dW = 0 Then
-                yp = 0
-            Else
-                yp = Int((dData(2, i) - dMinY) / dW)
-            End If
+            yp = If(dW <> 0, Int((dData(2, i) - dMinY) / dW), 0)
 
             ' Indices are truncated with Int. Any point past the last row or column is moved to
             ' the top-right cell rather than indexing outside the array.
@@ -410,11 +406,7 @@ Public Class dlgRegSimpleLinear
             dYp = dBeta(1, 1) + (dMinX + Col * dH) * dBeta(2, 1)
             ' The line's row is rounded by the implicit Integer conversion, unlike the truncated
             ' point cells. "-" is drawn only in empty cells, so counts stay visible.
-            If dW = 0 Then
-                n2 = 0
-            Else
-                n2 = (dYp - dMinY) / dW
-            End If
+            n2 = If(dW <> 0, (dYp - dMinY) / dW, 0)
 
             If n2 >= 0 And n2 <= cRow Then
                 If s(n2, Col) = " " Then s(n2, Col) = "-"
