@@ -442,16 +442,18 @@ Public Class dlgCat1SamplePtest
         Dim dPi As Double
         Dim j As Integer
 
-        ' The observed count is counted once here. After that, only outcomes strictly less likely
-        ' than it are added. The * and ** marks in the table follow the same rule.
+        ' Every outcome no more likely than the observed count is added, the observed count
+        ' included. The small margin keeps an equally likely outcome, such as the mirror count
+        ' when dP is 0.5, whose probability differs only by rounding. The * and ** marks in the
+        ' table follow the same rule.
         dPfreq = findPfromNPX(iLess, dP, iFreq)
 
         ' find p value two tailed
-        dPtwo = dPfreq
+        dPtwo = 0
 
         For j = 0 To iLess
             dPi = findPfromNPX(iLess, dP, j)
-            If dPi < dPfreq Then
+            If dPi <= dPfreq * (1 + 0.0000001) Then
                 dPtwo += dPi
             End If
         Next j
@@ -480,11 +482,11 @@ Public Class dlgCat1SamplePtest
                 dProb = findPfromNPX(iLess, dP, i)
                 dSum += dProb
                 sTemp += "  P(freq = " & writeIntegerRight(2, i) & ") = " & writeD4R(6, dProb)
-                ' ** marks the observed count. * marks outcomes less likely than it, so the marked
-                ' rows sum to the two-sided exact p-value.
+                ' ** marks the observed count. * marks outcomes no more likely than it, so the
+                ' marked rows sum to the two-sided exact p-value.
                 If i = iFreq Then
                     sTemp += "  **"
-                ElseIf dProb < dPfreq Then
+                ElseIf dProb <= dPfreq * (1 + 0.0000001) Then
                     sTemp += "  * "
                 Else
                     sTemp += "    "

@@ -217,6 +217,11 @@ Public Class NonparametricTests
                      Ui.Forms.dlgCat1SamplePtest.txtTotal.Text = ""
                  End Sub),
             "= 9 / 12 = 0.75")
+        ' 9 'yes' of 11 against 0.5: the mirror count 2 is as likely as 9, so the exact two-sided
+        ' p-value is P(X <= 2) + P(X >= 9) = 2 * (1 + 11 + 55) / 2 ^ 11 = 134 / 2048 = 0.0654296875.
+        Has(Test("{ yes yes no yes yes yes no yes yes yes yes }", Function(m) m.OneSampleProportionTestToolStripMenuItem,
+                 Function() Ui.Forms.dlgCat1SamplePtest.OK_Button, Sub() Ui.Forms.dlgCat1SamplePtest.cboCat.Text = "yes"),
+            "= 9 / 11 = 0.818182", "p-value = 0.06543  (sum of all * and **)" & vbCrLf & "  --> Cannot reject")
     End Sub
 
     <Fact>
