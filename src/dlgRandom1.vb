@@ -812,14 +812,14 @@ ErrorHandler:
         Dim dObsPValue As Double
 
         s = ""
-        ' The smaller one-sided tail is compared with the whole significance level, not half of
-        ' it.
+        ' The alternative is two-sided, so the smaller one-sided tail is compared with half the
+        ' significance level.
         If dPleft < dPright Then
             dObsPValue = dPleft
         Else
             dObsPValue = dPright
         End If
-        If dObsPValue < dSigLevel Then
+        If dObsPValue < dSigLevel / 2 Then
             s = s & "    Reject the null hypothesis at the " & CStr(sSigLevel) _
                   & " significance level." & vbCrLf
             s = s & "    The observations in the sample are not randomly generated." & vbCrLf

@@ -291,6 +291,14 @@ Public Class ParametricTests
         ' 5 rises (12-15, 11-18, 14-19, 13-17, 10-20) and 6 falls.
         Assert.Contains("Up    = 5", s)
         Assert.Contains("Down  = 6", s)
+        ' BBB AAAAA BB about the median and the mean (both 5.5): 3 runs of n1 = n2 = 5. Exact
+        ' P(R <= 3) = (2 + 8) / C(10, 5) = 10 / 252 = 0.0397 is the smaller tail, so the two-sided
+        ' p-value 0.0794 does not reject at 5%.
+        Ui.Menu("[S] = { 1 2 3 6 7 8 9 10 4 5 }", Function(m) m.RandomnessTestForSequenceToolStripMenuItem)
+        Ok(Of dlgRandom1)()
+        s = R()
+        Assert.Contains("P(RUN<=3) = 0.0397" & vbLf & "    P(RUN>=3) = 0.9921" & vbLf & vbLf & "    Fail to reject", s)
+        Assert.Contains("P(Run<=3) = 0.0397" & vbLf & "    P(Run>=3) = 0.9921" & vbLf & vbLf & "    Fail to reject", s)
     End Sub
 
     <Fact>
