@@ -934,9 +934,9 @@ L:
 
             Call setInitialValues()
             Call findVectorSi()
-            Call findHowManyTies()
-            ' Rebuilds dDataSorted from the resampled dData, which findRank reads.
+            ' Rebuilds dDataSorted from the resampled dData, which findHowManyTies and findRank read.
             Call sortNewData()
+            Call findHowManyTies()
             Call findRank()
             Call adjustRank()
 

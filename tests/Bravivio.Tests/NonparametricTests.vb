@@ -158,6 +158,16 @@ Public Class NonparametricTests
         Dim r As String = Test(SkillingsMack, Function(m) m.SkillingsMackTestToolStripMenuItem, Function() Ui.Forms.dlgSkillingsMack.OK_Button)
         Has(r, "      2 |     3.1     3.9     3.4       .", "S' = { 4 3 4 3 4 }", "A' = { -10.44  5.61  -2.32  7.15 }",
             "A'S(-1)A = 11.813797", "P(>X) = 0.008049")
+        ' Three blocks of 1 2 3 give X = 6, the largest X of three treatments in three blocks. Of the
+        ' 3^9 equally likely resamples of the pooled values, only the 6 that put all three blocks in
+        ' one and the same order of 1, 2, 3 reach it, so about 6 / 19683 * 20000 = 6 of the 20000
+        ' runs succeed (counted over all resamples with python3). Ties taken from the sorted data
+        ' before it is rebuilt for the resample give about 2400, so 200 (1%) parts the two.
+        r = Test("{ 1 2 3 }" & vbLf & "{ 1 2 3 }" & vbLf & "{ 1 2 3 }", Function(m) m.SkillingsMackTestToolStripMenuItem,
+                 Function() Ui.Forms.dlgSkillingsMack.OK_Button, Sub() Ui.Forms.dlgSkillingsMack.CheckBoxMonteCarlo.Checked = True)
+        Has(r, "A'S(-1)A = 6", "Number of Simulations = 20000")
+        Dim successes As Integer = CInt(Text.RegularExpressions.Regex.Match(r, "Number of Successes \(X >= 6\) = (\d+)").Groups(1).Value)
+        Assert.InRange(successes, 0, 200)
     End Sub
 
     <Fact>
