@@ -617,16 +617,13 @@ ErrorHandler:
             findRank()
             findRankSum()
 
-            ' A shuffle whose rank sums are not ascending counts as neither greater nor equal, but
-            ' it still counts in the denominator [iN].
-            If isAscendingRank() = True Then
-                findPageL()
+            ' Every shuffle counts, whether or not its rank sums are ascending.
+            findPageL()
 
-                If dL > dLOld Then
-                    iCountGreater = iCountGreater + 1
-                ElseIf dL = dLOld Then
-                    iCountEqual = iCountEqual + 1
-                End If
+            If dL > dLOld Then
+                iCountGreater = iCountGreater + 1
+            ElseIf dL = dLOld Then
+                iCountEqual = iCountEqual + 1
             End If
 
         Next iCase

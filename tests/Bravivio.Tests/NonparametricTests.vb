@@ -151,6 +151,14 @@ Public Class NonparametricTests
         Has(Test("{ 2.1 2.9 3.5 4.2 }" & vbLf & "{ 1.8 2.6 2.4 3.9 }" & vbLf & "{ 2.5 2.7 3.8 3.6 }" & vbLf & "{ 1.9 3.1 3.3 4.0 }",
                  Function(m) m.ToolStripMenuItem2, Function() Ui.Forms.dlgPageTrend.OK_Button),
             "= 118", "P(>Z) = 0.000911")
+        ' Shuffled: the rank sums are 8, 8, 8 (L = 48). Over all 6^4 orders of the ranks within the blocks,
+        ' 747 give L >= 48, but only 345 of these have ascending rank sums: 747 / 1296 = 0.5764 against
+        ' 0.2662. The standard error of 20000 shuffles is 0.0035.
+        Dim p As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(
+            Test("{ 3 1 2 }" & vbLf & "{ 4 5 6 }" & vbLf & "{ 7 9 8 }" & vbLf & "{ 12 11 10 }", Function(m) m.ToolStripMenuItem2,
+                 Function() Ui.Forms.dlgPageTrend.OK_Button, Sub() Ui.Forms.dlgPageTrend.CheckBoxMonteCarlo.Checked = True),
+            "P\(>=L\) = \d+ / 20000 = ([0-9.]+)")
+        Assert.InRange(Double.Parse(p.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), 0.54, 0.61)
     End Sub
 
     <Fact>
