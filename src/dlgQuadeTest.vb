@@ -290,9 +290,9 @@ L0:
         Dim iPer As Integer
 
         For iPer = 1 To iPerson
-            ' dMax and dMin are per-block extremes taken from module-level arrays. This routine
-            ' only takes their difference.
-            dBlockRange(iPer) = dMax(iPer) - dMin(iPer)
+            ' Each block's row of dDataSorted is ascending, so its range is the last value minus
+            ' the first.
+            dBlockRange(iPer) = dDataSorted(iPer, iTreat) - dDataSorted(iPer, 1)
         Next iPer
 
     End Sub
@@ -1194,6 +1194,7 @@ L0:
             '
             'Analyze this new data set.
             '
+            sortNewData()
             findBlockRange()
             sBlockRank = findRankOfArray(iPerson, dBlockRange)
             findBlockRank()

@@ -144,6 +144,14 @@ Public Class NonparametricTests
                  Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button, Sub() Ui.Forms.dlgQuadeTest.radioTreatment.Checked = True)
         Has(r, "Group 1: ( Tr1 )", "Group 2: ( Tr2, Tr3 )", "Group 3: ( Tr3, Tr4 )")
         Assert.DoesNotContain("Group 4", r)
+        ' Bootstrapped: F = 3. Over all 6^6 draws of the six cells from the pooled values, 12354 give
+        ' F >= 3 with each draw's own block ranges (0.2648), but 18450 (0.3954) with the ranges of
+        ' the data. The standard error of 20000 draws is 0.0031.
+        Dim p As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(
+            Test("{ 9 7 3 }" & vbLf & "{ 8 2 6 }", Function(m) m.QuadeTestToolStripMenuItem1, Function() Ui.Forms.dlgQuadeTest.OK_Button,
+                 Sub() Ui.Forms.dlgQuadeTest.CheckBoxMonteCarlo.Checked = True),
+            "P\(Success\) = \d+ / 20000 = ([0-9.]+)")
+        Assert.InRange(Double.Parse(p.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), 0.23, 0.3)
     End Sub
 
     <Fact>
