@@ -171,10 +171,12 @@ Public Class dlgSiegelTukey
 
         ReDim sRank(kNt)
         ' The split point puts the first half of the sorted positions (plus the middle one when
-        ' the total is odd) into the rising-from-the-low-end pass. With 6 values cSplit is 3.75,
-        ' so positions 1-3 get ranks 1, 4, 5. With 5 values cSplit is 3.25, so positions 1-3 again
-        ' get 1, 4, 5.
+        ' the total is odd and the middle position is odd) into the rising-from-the-low-end pass.
+        ' With 6 values cSplit is 3.75, so positions 1-3 get ranks 1, 4, 5. With 5 values cSplit is
+        ' 3.25, so positions 1-3 again get 1, 4, 5. With 7 values cSplit is 3.75, so the middle
+        ' position 4 gets rank 7 from the high end: 1, 4, 5, 7, 6, 3, 2.
         cSplit = 0.5 * kNt + 0.75
+        If kNt Mod 4 = 3 Then cSplit = cSplit - 0.5
         For i = 1 To kNt
             If i < cSplit Then
                 'if this is odd number element, start from lowest

@@ -201,6 +201,10 @@ Public Class NonparametricTests
         ' R1 = 43 above its mean 42: the 0.5 is taken toward the mean.
         Has(Test(Apart, Function(m) m.SiegelTukeyTestToolStripMenuItem, Function() Ui.Forms.dlgSiegelTukey.OK_Button),
             "R1 = 43", "Numerator = 43 - (6)(6 + 7 + 1) / 2 - 0.5 = 0.5", "Z = 0.5 / 7 = 0.071429", "P(>Z) = 0.471528")
+        ' 7 values: ST ranks by sorted position 1, 4, 5, 7, 6, 3, 2 (the middle one gets 7), so R1 = 1 + 4 + 7 + 2
+        ' and U1 = 4; 11 of the C(7, 4) = 35 rank sets of sample 1 give U1 <= 4 (counted apart).
+        Has(Test("[A] = { 10 16 20 30 }" & vbLf & "[B] = { 18 21 25 }", Function(m) m.SiegelTukeyTestToolStripMenuItem, Function() Ui.Forms.dlgSiegelTukey.OK_Button),
+            "R1 = 14", "R2 = 14", "P(X <= 4) = 0.314286")
     End Sub
 
     <Fact>
