@@ -465,7 +465,7 @@ NextRun:
                 itiee = i
             End If
             '
-            If (i = kTotal - 2 And iTie(i + 1) > 0) Then
+            If (i = kTotal - 1 And iTie(i + 1) > 0) Then
                 itiee = i + 1
             End If
             '

@@ -40,6 +40,10 @@ Public Class NonparametricTests
         ' The tied 3s and 4s allow 4 to 6 runs (all orders of the ties enumerated apart).
         Has(Test("{ 1 2 3 4 5 }" & vbLf & "{ 3 4 6 7 8 }", Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
             "Runs =    4      Runs =    6", "P(min) = P(Run <= 4) = 0.166667", "P(max) = P(Run <= 6) = 0.642857")
+        ' The three tied 8s come last; of their orders 1 2 2, 2 1 2 and 2 2 1 (all enumerated apart) the first
+        ' gives the most runs, 6, and P(Run <= 6) = 31/35 for n1 = n2 = 4 (counted over the C(8, 4) orders).
+        Has(Test("{ 1 2 4 8 }" & vbLf & "{ 3 7 8 8 }", Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
+            "Runs =    5      Runs =    6", "P(max) = P(Run <= 6) = 0.885714")
     End Sub
 
     <Fact>
