@@ -549,8 +549,9 @@ NextRun:
                     End If
                 Else
                     ' Inside the data, the block starts with the label opposite the entry before
-                    ' it, adding a run boundary.
-                    If iWhichSample(itied - 1) = 2 Then
+                    ' it in the most-runs order, which a tie block just before has already rewritten,
+                    ' adding a run boundary.
+                    If nWhichSample(itied - 1) = 2 Then
                         bSymbol = False
                         For j As Integer = itied To itiee
                             If iSample1 > 0 And bSymbol = False Then

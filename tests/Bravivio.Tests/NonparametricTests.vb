@@ -44,6 +44,10 @@ Public Class NonparametricTests
         ' gives the most runs, 6, and P(Run <= 6) = 31/35 for n1 = n2 = 4 (counted over the C(8, 4) orders).
         Has(Test("{ 1 2 4 8 }" & vbLf & "{ 3 7 8 8 }", Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
             "Runs =    5      Runs =    6", "P(max) = P(Run <= 6) = 0.885714")
+        ' Tied 3s and 4s side by side: of the four orders of their labels (enumerated apart) 2 1, 2 1 gives
+        ' the most runs, 1 1 2 1 2 1 2 2 = 6, again with P(Run <= 6) = 31/35.
+        Has(Test("{ 1 2 3 4 }" & vbLf & "{ 3 4 5 6 }", Function(m) m.WaldWolfowitzRunsTestToolStripMenuItem1, Function() Ui.Forms.dlgWaldWolfowitzRunsTest.OK_Button),
+            "Runs =    4      Runs =    6", "P(max) = P(Run <= 6) = 0.885714")
     End Sub
 
     <Fact>
