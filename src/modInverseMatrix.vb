@@ -4,10 +4,10 @@ Module modInverseMatrix
     Private dInvMatrix(,) As Double
     Private dCheckIdentity(,) As Double
     Private dDeterminant As Double
-    Private iInvMatrix(,) As Integer
+    Private iInvMatrix(,) As Double
 
     ''' <summary>
-    ''' Shows the input first so the report keeps it even when no inverse exists. The integer form
+    ''' Shows the input first so the report keeps it even when no inverse exists. The adjugate
     ''' must be built before it is printed or checked.
     ''' </summary>
     Public Sub runFindInverseMatrix()
@@ -104,9 +104,8 @@ Module modInverseMatrix
     End Sub
 
     ''' <summary>
-    ''' Determinant times inverse is the adjugate, which is whole when the input is. Storing into
-    ''' Integer rounds half to even: with a determinant of 2, an entry of 0.75 gives 1.5, which is
-    ''' stored as 2.
+    ''' Determinant times inverse is the adjugate, which is whole when the input is. It is kept as
+    ''' a Double, so fractional entries and entries beyond the Integer range stay as they are.
     ''' </summary>
     Private Sub findIntPartOfInverseMatrix()
         Dim i, j As Integer

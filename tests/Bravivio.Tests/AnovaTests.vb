@@ -410,6 +410,10 @@ Public Class AnovaTests
         Dim check As String = Job("{ 0.5 1 } { 1 4 }", Function(m) m.InverseToolStripMenuItem)
         Has(check.Substring(check.IndexOf("FOR CHECKING")), "{     1     0 }", "{     0     1 }")
         Has(Job("{ 1 2 } { 2 4 }", Function(m) m.InverseToolStripMenuItem), "Inverse matrix does not exist!")
+        ' cofactors in exact fractions (python): det 9999950000, adjugate row 1 = (2500000000 -50000 0),
+        ' beyond the Integer range
+        Has(Job("[R1] = { 4 1 0 } [R2] = { 1 50000 0 } [R3] = { 0 0 50000 }", Function(m) m.InverseToolStripMenuItem),
+            "DETERMINANT = 9999950000", "{          2.5e9         -50000              0 }", "1/9999950000 {         -50000         200000              0 }")
     End Sub
 
     <Fact>
