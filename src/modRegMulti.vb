@@ -751,13 +751,14 @@ ErrorFound:
         Next
 
         str &= " TEST FOR THE COEFFICIENTS"
-        ' For y = A * e^(Bx) the fitted intercept is ln A, so A is shown as e raised to it. The
-        ' untransformed value and its SE are kept for the interval below.
+        ' For y = A * e^(Bx) the fitted intercept is ln A, so A is shown as e raised to it, and its
+        ' SE as A times the SE of ln A (delta method). The untransformed value and its SE are kept
+        ' for the interval below.
         If iWhich = 2 Then
             str &= " FOR Y = A * E^BX"
             dMeanForLog = dBetaZero(1) : dSEForLog = dSEbeta(1)
             dBetaZero(1) = Math.E ^ dBetaZero(1)
-            dSEbeta(1) = Math.E ^ dSEbeta(1)
+            dSEbeta(1) = dBetaZero(1) * dSEbeta(1)
         End If
         str = str & vbCrLf & vbCrLf
 
