@@ -1984,10 +1984,10 @@ Module modMySub
         dStepY = dRangeY / imax
 
         ' The number of pairs comes from group 1, so group iGr2 must have at least that many
-        ' values.
+        ' values. A group whose values are all equal has a zero step and goes to column or row 0.
         For k = 1 To m
-            ix = Int((dData(iGr1, k) - xMin) / dStepX)
-            iy = Int((dData(iGr2, k) - yMin) / dStepY)
+            ix = If(dStepX <> 0, Int((dData(iGr1, k) - xMin) / dStepX), 0)
+            iy = If(dStepY <> 0, Int((dData(iGr2, k) - yMin) / dStepY), 0)
 
             If ix > jmax Or iy > imax Then
                 ix = jmax

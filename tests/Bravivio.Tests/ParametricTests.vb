@@ -266,6 +266,15 @@ Public Class ParametricTests
         Assert.Contains("Y = 3.358766 + 1.331169(X1) + 1.616883(X2)", R())
         Assert.Contains("R Sq = 99.7%", R())
         Assert.True(Drawn())
+        Ui.Menu("[X1] = { 1 2 3 4 5 6 7 8 }" & vbCrLf & "[X2] = { 4 4 4 4 4 4 4 4 }" & vbCrLf & "[Y] = { 9 8 14 12 20 19 26 25 }",
+                Function(m) m.LinearToolStripMenuItem1)
+        Ok(Of dlgRegMultiLinear)()
+        ' X2 all 4: its plot against Y puts every pair in column 0, on rows Int((Y - 8) / (18 / 24))
+        ' = 1, 0, 8, 5, 16, 14, 24, 22 (by hand), so the top row (Y 26) and the bottom row (Y 8)
+        ' each hold one. Then X'X, with a column that is 4 times the intercept's, has no inverse.
+        Assert.Contains("  Y +1" & Space(60) & "+ 26.00" & vbLf, R())
+        Assert.Contains("    +1" & Space(60) & "+ 8.00" & vbLf, R())
+        Assert.Contains("ERROR IN FINDING INVERSE MATRIX", R())
     End Sub
 
     <Fact>
