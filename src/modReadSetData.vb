@@ -487,7 +487,9 @@ ErrHandle:
 
         End If
 
-        If JaCa = 2 Then
+        ' Three-level data is counted by its first two levels here as well, since FirstWork's
+        ' statistics read jElement and dData2 for every layout with a second level.
+        If JaCa >= 2 Then
             ReDim jElement(Ja1Su, Ja2Su)
             For i = 1 To Ja1Su
                 For M1 = 1 To Ja2Su
@@ -565,7 +567,7 @@ ErrHandle:
 
         End If
 
-        If JaCa = 2 Then
+        If JaCa >= 2 Then
             XNM = findMaxElement2()
             ReDim dData2(Ja1Su, Ja2Su, XNM)
             ReDim dData2Sort(Ja1Su, Ja2Su, XNM)

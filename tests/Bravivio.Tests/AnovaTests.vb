@@ -117,6 +117,11 @@ Public Class AnovaTests
                 Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1, Sub() Ui.Forms.dlgANOVA2R.OK_Button.PerformClick())
         Ui.Run(Sub() isDecimalComma = False)
         Has(comma, "87,06", "86,41")
+        ' three labels per group, and three first-factor levels where the runs above had two:
+        ' not this layout, so its help shows
+        Has(Job("[F][M][A] = { 90 88 } [F][L][A] = { 88 86 } [M][M][A] = { 90 92 } [M][L][A] = { 84 84 } [O][M][A] = { 80 85 } [O][L][A] = { 86 80 }",
+                Function(m) m.TwoWayANOVArepetitionToolStripMenuItem1),
+            "DATA FORMAT FOR TWO FACTORS WITH REPLICATION")
     End Sub
 
     <Fact>
