@@ -1723,8 +1723,8 @@ Module modMySub
             sumDiffSq += DiffSq
 
             sDoc &= modMyFunction.writeIntegerRight(6, j)
-            sDoc &= modMyFunction.writeStringRight(iTotLength, dData(1, j).ToString)
-            sDoc &= modMyFunction.writeStringRight(iTotLength, dData(2, j).ToString)
+            sDoc &= modMyFunction.writeStringRight(iTotLength, dData(iGr1, j).ToString)
+            sDoc &= modMyFunction.writeStringRight(iTotLength, dData(iGr2, j).ToString)
             sDoc &= modMyFunction.writeDAR(iTotLength, Diff)
             sDoc &= modMyFunction.writeDAR(iTotLength * 2 - 8, DiffSq) & vbCrLf
 
@@ -1733,8 +1733,8 @@ Module modMySub
         sDoc &= "  ----" & modMyFunction.writeSymbol(iTotLength, "-") & modMyFunction.writeSymbol(iTotLength, "-")
         sDoc &= modMyFunction.writeSymbol(iTotLength, "-") & modMyFunction.writeSymbol(iTotLength * 2 - 8, "-") & vbCrLf
         sDoc &= "   Sum"
-        sDoc &= modMyFunction.writeDAR(iTotLength, dSum(1))
-        sDoc &= modMyFunction.writeDAR(iTotLength, dSum(2))
+        sDoc &= modMyFunction.writeDAR(iTotLength, dSum(iGr1))
+        sDoc &= modMyFunction.writeDAR(iTotLength, dSum(iGr2))
         sDoc &= modMyFunction.writeDAR(iTotLength, sumDiff)
         sDoc &= modMyFunction.writeDAR(iTotLength * 2 - 8, sumDiffSq) & vbCrLf
         sDoc &= vbCrLf & vbCrLf
